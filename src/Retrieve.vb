@@ -1,0 +1,7 @@
+Partial Public Class Retrieve
+    Public Sub New()
+        MyBase.New()
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+End Class
