@@ -472,7 +472,7 @@ Partial Module AllCommonStuff
 
         While I >= 1
             sX = Mid(sOldOutPath, I, 1)
-            If sX = "\" Then
+            If sX = "\" Or sX = "/" Then
                 Exit While
             End If
             I = I - 1

@@ -29,13 +29,6 @@ Partial Module AllCommonStuff
     ''' </summary>
     Public Const HH_HELP_CONTEXT As Integer = &HF
 
-    ''' <summary>
-    ''' A Declare with no Ansi, Unicode or Auto modifier defaults to Ansi, and it is bound to the
-    ''' "HtmlHelpA" entry point. pszFile is therefore marshalled as an ANSI string, and characters
-    ''' outside the current code page are replaced on the way. With uCommand = HH_HELP_CONTEXT,
-    ''' dwData carries the numeric topic context ID.
-    ''' </summary>
-    Public Declare Function HtmlHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hwndCaller As Integer, ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As Integer) As Integer
 
 
     ''' <summary>
@@ -109,6 +102,7 @@ Partial Module AllCommonStuff
     Public BarcodeField As String
     Public BasePriceLevel As String
     Public LorviDorFlag As Int16
+    Public QuateLorsFlag As Short
     Public ConversionField As Int32
     Public DefaultUOM As String
     Public EANPrefixField As String
@@ -126,6 +120,7 @@ Partial Module AllCommonStuff
     Public HeadOffStoreID As String
     Public HeadOfficeText As String
     Public BrivodexDriver As Boolean
+    Public HuxleyDriver As Boolean
     Public InvoiceStatus As Int16                 ' Paid or Unpaid
     Public InvoiceType As Int16                 ' Sales or Purchases
     Public ItemsPriceMatrixHasBeenRead As Boolean

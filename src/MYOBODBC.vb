@@ -14,12 +14,8 @@ Module MYOBODBC
    Private Declare Function GetModuleHandle Lib "kernel32" Alias "GetModuleHandleA" (ByVal lpModuleName As String) As Integer
    Private Declare Function GetCurrentProcess Lib "kernel32" () As Integer
    Private Declare Function IsWow64Process Lib "kernel32" (ByVal hProc As Integer, ByRef bWow64Process As Boolean) As Integer
-   Declare Function GetSystemDefaultLCID Lib "kernel32" () As Integer
-   Declare Function GetLocaleInfo Lib "kernel32" Alias "GetLocaleInfoA" (ByVal Locale As Integer, ByVal LCType As Integer, ByVal lpLCData As String, ByVal cchData As Integer) As Integer
-   Declare Function SetLocaleInfo Lib "kernel32" Alias "SetLocaleInfoA" (ByVal Locale As Integer, ByVal LCType As Integer, ByVal lpLCData As String) As Integer
    Private Const WM_SETTINGCHANGE As Integer = 26
    Private Const HWND_BROADCAST As Integer = 65535
-   Public Declare Function PostMessage Lib "user32" Alias "PostMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Object) As Integer
    Dim sCollUID As String
    Dim sPaidUID As String
    Dim sCollAcCode As String
@@ -138,7 +134,7 @@ Module MYOBODBC
          Company = service1.Get(APIDataFile, APICredentials)
          ReportCompany = service1.Get(APIDataFile, APICredentials).CompanyName
       Catch ex As Exception
-         Dim messageText = InterpretMYOBException(ex)
+         Dim messageText = SelreliaExceptionInterpreter.InterpretMYOBException(ex)
          MessageBox.Show(messageText, "Error")
          Okay = False
          Exit Sub

@@ -7,7 +7,6 @@ Imports MYOB.AccountRight.SDK.Services
 #End Region
 
 Public Class Main_Form
-    Private Declare Function HtmlHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hwndCaller As Integer, ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As Integer) As Integer
     Private NbrARFiles As Int16
     Private Sub Main_Form_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         ' Esc (27) closes the form. The character is written back unchanged, and only a zero
@@ -174,7 +173,7 @@ loc_EndStart:
                 ConvertToLocal = -1
             End If
         End If
-        If LockTest Then
+        If RegNbr.LockTest Then
             iNbr = MsgBox("You have the Lock Test active")
         End If
         ' Build and Revision are appended with no dot between them, so version 2.1 build 3

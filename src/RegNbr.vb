@@ -45,7 +45,6 @@ Public Class RegNbr
 	Private sSeries As String
 	Private RptPosn As Short
 
-    Private Declare Function GetVolumeInformation Lib "kernel32" Alias "GetVolumeInformationA" (ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As String, ByVal nVolumeNameSize As Integer, ByRef lpVolumeSerialNumber As Integer, ByRef lpMaximumComponentLength As Integer, ByRef lpFileSystemFlags As Integer, ByVal lpFileSystemNameBuffer As String, ByVal nFileSystemNameSize As Integer) As Integer
 
     Private Sub CmdCheckReg_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdValidate.Click
 
@@ -116,7 +115,7 @@ Public Class RegNbr
             SKVersionType = ""
             PreVersion264 = True
         Else
-            SKVersionType = Left(UserKey, 2)
+            SKVersionType = Strings.Left(UserKey, 2)
         End If
 
         If UserKey <> "" Then
@@ -247,7 +246,7 @@ Public Class RegNbr
         Else
             If LicenceType = "M" Then
                 sX = "M"
-                sX1 = Left(Today, 10)
+                sX1 = Strings.Left(Today, 10)
                 YY = Val(Mid(sX1, 7, 4))
                 N = 2200 - YY
                 MM = Val(Mid(sX1, 4, 2))
@@ -270,7 +269,7 @@ Public Class RegNbr
     Private Sub AddChar(ByRef DVal As Double, ByRef sRegKey As String)
 
         sX = LTrim(Str(DVal))
-        If Len(sX) > 1 Then sX = Right(sX, 1)
+        If Len(sX) > 1 Then sX = Strings.Right(sX, 1)
         sRegKey = sRegKey & sX
 
     End Sub
@@ -319,7 +318,7 @@ Public Class RegNbr
         End If
 
         'convert to into a hex nbr and add chars to make it up to 4 long
-        sHexKey = Hex(CInt(Left(sKeyNbr, 3)))
+        sHexKey = Hex(CInt(Strings.Left(sKeyNbr, 3)))
         N = 0
 
         Do While Len(sHexKey) < 4
@@ -349,7 +348,7 @@ Public Class RegNbr
         'put in the AnnualExpiry Date
         AnnualExpiryDate = sX1
 
-        sX = Left(sX1, 2) & Mid(sX1, 5, 3)
+        sX = Strings.Left(sX1, 2) & Mid(sX1, 5, 3)
         L = Val("&H" & sX)
 
     End Sub
@@ -362,7 +361,7 @@ Public Class RegNbr
             sGreeting = "Good Morning"
         Else
             N = InStr((sX), ":")
-            sX1 = Left$((sX), N - 1)
+            sX1 = Strings.Left((sX), N - 1)
             If (Len(sX1) = 1) Then
                 sX1 = "0" & sX1
             End If
@@ -411,7 +410,7 @@ Public Class RegNbr
 
             If LicenceType = "M" Then
                 sTxt = Mid(TestKey, LastGroupPosn)
-                MM = Val(Right(sTxt, 2)) - 24
+                MM = Val(Strings.Right(sTxt, 2)) - 24
                 If (MM >= 1 And MM <= 12) Then
                     Okay = True
                 Else
@@ -586,7 +585,7 @@ Public Class RegNbr
         Else
             PurchaseDateValid = True
             MM = Val(Mid((PurchaseDate), 5, 2))
-            sExpiryMonth = Months(MM) & " " & Left(PurchaseDate, 4)
+            sExpiryMonth = Months(MM) & " " & Strings.Left(PurchaseDate, 4)
         End If
 
     End Sub
@@ -620,7 +619,7 @@ Public Class RegNbr
 
             sX = "EXPIRED"
             MM = Val(Mid(sYYMM, 5, 2))
-            sExpiryMonth = Months(MM) & " " & Left(sYYMM, 4)
+            sExpiryMonth = Months(MM) & " " & Strings.Left(sYYMM, 4)
         End If
 
         If sBaseDate = sYYMM Then
@@ -716,8 +715,8 @@ Public Class RegNbr
 
 
         GetVolumeInformation(DriveLetter, Disk, xMaxLen, VolumeSerialNumber, MaximumComponentLength, FileSystemFlags, VolumeNameBuffer, FileSystemNameSize)
-        Disk = Left$(Disk, InStr(1, Disk, Chr(0)) - 1)
-        VolumeNameBuffer = Left$(VolumeNameBuffer, InStr(1, VolumeNameBuffer, Chr(0)) - 1)
+        Disk = Strings.Left(Disk, InStr(1, Disk, Chr(0)) - 1)
+        VolumeNameBuffer = Strings.Left(VolumeNameBuffer, InStr(1, VolumeNameBuffer, Chr(0)) - 1)
         If VolumeSerialNumber < 0 Then
             VolumeSerialNumber = 0 - VolumeSerialNumber
         End If
@@ -727,12 +726,12 @@ Public Class RegNbr
             sTxt = sTxt & sTxt
         Loop
 
-        If Len(sTxt) > 9 Then sTxt = Left(sTxt, 9)
+        If Len(sTxt) > 9 Then sTxt = Strings.Left(sTxt, 9)
         BLock = Val(sTxt)
         GBLock = BLock * 2
 
         sTxt = LTrim(GBLock)
-        If Len(sTxt) > 9 Then sTxt = Left(sTxt, 9)
+        If Len(sTxt) > 9 Then sTxt = Strings.Left(sTxt, 9)
 
         If Val(sTxt) > 100000000 Then hv0 = 1 Else hv0 = 0
         sX = ""

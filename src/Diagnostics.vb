@@ -1,0 +1,3 @@
+Public Class Diagnostics
+
+End Class

@@ -1,0 +1,4 @@
+Public Class FilterGroupSimple
+    Public WithEvents CmdGroups As New System.Windows.Forms.ComboBox
+    Public ExitOkay As Short
+End Class

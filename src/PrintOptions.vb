@@ -1,0 +1,3 @@
+Public Class PrintOptions
+
+End Class

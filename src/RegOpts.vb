@@ -1,0 +1,3 @@
+Public Class RegOpts
+
+End Class

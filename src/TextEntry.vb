@@ -1,0 +1,3 @@
+Public Class TextEntry
+
+End Class
