@@ -201,6 +201,7 @@ Partial Module AllCommonStuff
         ReadINIFile()
 
         LoadSystemDetails()
+        CheckRegistration()
 
         SideKickMode = True 'switch to set up user modifiable print object positions
 
@@ -377,7 +378,7 @@ ErrorHandler:
             PrintLine(1, "APIFileUID=") 'Long file UID for file selected
             PrintLine(1, "APILocation=") 'L for local desktop, N for Next or C for Cloud
             PrintLine(1, "APIUserName=") 'User account User Name for API
-            PrintLine(1, "APIUseID=") 'User account User ID for API
+            PrintLine(1, "APIUserID=") 'User account User ID for API
             PrintLine(1, "APIPassword=") 'User account Password for API
             PrintLine(1, "APIRemote=") 'Y for external server, N for localhost:8080
             PrintLine(1, "APIServerName=") 'Server address, if x.x.x.x

@@ -44,7 +44,7 @@ Partial Module AllCommonStuff
         If Key = "APIFileUID" Then APIFileUID = Value
         If Key = "APILocation" Then APILocation = Value
         If Key = "APIUserName" Then APIUsername = Value '2.1.5.1
-        If Key = "APIUseID" Then APIUserID = Value '2.1.5.1
+        If Key = "APIUserID" Then APIUserID = Value '2.1.5.1
         ' The password is stored encrypted in the file and decrypted as it is loaded.
         If Key = "APIPassword" Then APIPassword = MYOBODBC.Decrypt(Value)
         If Key = "APIRemote" Then APIRemote = Value

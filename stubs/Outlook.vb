@@ -8,7 +8,7 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         olMailItem = 0
     End Enum
 
-    <Runtime.InteropServices.ProgId("Outlook.Application")>
+    <Global.System.Runtime.InteropServices.ProgId("Outlook.Application")>
     Public Class Application
         Public Function GetNamespace(Type As String) As [NameSpace]
             Return New [NameSpace]

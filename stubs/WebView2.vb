@@ -40,7 +40,7 @@ Namespace Global.Microsoft.Web.WebView2.WinForms
         End Sub
 
         Private Sub Navigated()
-            Dim redirect As String = Web.HttpUtility.ParseQueryString(_source.Query)("redirect_uri")
+            Dim redirect As String = Global.System.Web.HttpUtility.ParseQueryString(_source.Query)("redirect_uri")
             If _source.AbsolutePath.EndsWith("/authorize") AndAlso redirect <> "" Then
                 _source = New Uri(redirect & "?code=" & Guid.NewGuid().ToString("N") & "&scope=CompanyFile")
             End If
