@@ -35,7 +35,7 @@ Partial Class Diagnostics
         Me.LstDetails.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
         Me.LstDetails.Location = New System.Drawing.Point(12, 12)
         Me.LstDetails.Name = "LstDetails"
-        Me.LstDetails.Size = New System.Drawing.Size(536, 280)
+        Me.LstDetails.Size = New System.Drawing.Size(536, 215)
         Me.LstDetails.TabIndex = 0
         Me.LstDetails.View = System.Windows.Forms.View.Details
         '
@@ -52,7 +52,7 @@ Partial Class Diagnostics
         'CmdOK
         '
         Me.CmdOK.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.CmdOK.Location = New System.Drawing.Point(459, 302)
+        Me.CmdOK.Location = New System.Drawing.Point(459, 237)
         Me.CmdOK.Name = "CmdOK"
         Me.CmdOK.Size = New System.Drawing.Size(89, 28)
         Me.CmdOK.TabIndex = 1
@@ -64,7 +64,7 @@ Partial Class Diagnostics
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.CmdOK
-        Me.ClientSize = New System.Drawing.Size(560, 340)
+        Me.ClientSize = New System.Drawing.Size(560, 277)
         Me.Controls.Add(Me.LstDetails)
         Me.Controls.Add(Me.CmdOK)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog

@@ -1,4 +1,6 @@
+''' <summary>
+''' The group picker as Statements names it: nothing its caller uses differs from FilterGroup, so
+''' it is that form (CmdGroups, ExitOkay, OK setting SelectedGroup) under a second default instance.
+''' </summary>
 Public Class FilterGroupSimple
-    Public WithEvents CmdGroups As New System.Windows.Forms.ComboBox
-    Public ExitOkay As Short
 End Class

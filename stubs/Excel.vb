@@ -98,7 +98,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
         Public Sub PrintPreview()
         End Sub
 
-        ' The plain PDF: each used row of the first sheet as one line of text, 60 lines a page.
+        ' The plain PDF: each used row of the first sheet as one line of text, about 60 lines a page.
         Private Sub WritePdf(file As String)
             Dim doc As New PdfSharpCore.Pdf.PdfDocument, font As New XFont("DejaVu Sans", 9), g As XGraphics = Nothing, y = 800
             For Each row In WB.Worksheet(1).RowsUsed()
@@ -112,14 +112,9 @@ Namespace Global.Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Worksheet
-        Friend WS As IXLWorksheet, PS As PageSetup
-        Public ReadOnly Property PageSetup As PageSetup
-            Get
-                If PS Is Nothing Then PS = New PageSetup With {.WS = WS}
-                Return PS
-            End Get
-        End Property
-        Public ReadOnly Property HPageBreaks As New HPageBreaks With {.WS = Me}
+        Friend WS As IXLWorksheet
+        Public ReadOnly Property PageSetup As New PageSetup With {.W = Me}
+        Public ReadOnly Property HPageBreaks As New HPageBreaks With {.W = Me}
         Public ReadOnly Property Cells As Range
             Get
                 Return New Range(WS, 1, 1, XLHelper.MaxRowNumber, XLHelper.MaxColumnNumber)
@@ -143,10 +138,10 @@ Namespace Global.Microsoft.Office.Interop.Excel
     End Class
 
     Public Class PageSetup
-        Friend WS As IXLWorksheet, Wide As Object = 1, Tall As Object = 1
+        Friend W As Worksheet, Wide As Object = 1, Tall As Object = 1
         Public WriteOnly Property Orientation As Object
             Set(v As Object)
-                WS.PageSetup.PageOrientation = If(CInt(v) = XlPageOrientation.xlLandscape, ClosedXML.Excel.XLPageOrientation.Landscape, ClosedXML.Excel.XLPageOrientation.Portrait)
+                W.WS.PageSetup.PageOrientation = If(CInt(v) = XlPageOrientation.xlLandscape, ClosedXML.Excel.XLPageOrientation.Landscape, ClosedXML.Excel.XLPageOrientation.Portrait)
             End Set
         End Property
         Public WriteOnly Property FitToPagesWide As Object
@@ -162,16 +157,16 @@ Namespace Global.Microsoft.Office.Interop.Excel
         ' As in Excel, the FitToPages values count only once Zoom is False.
         Public WriteOnly Property Zoom As Object
             Set(v As Object)
-                If TypeOf v Is Boolean AndAlso Not v Then WS.PageSetup.FitToPages(CInt(Wide), CInt(Tall)) Else WS.PageSetup.Scale = CInt(v)
+                If TypeOf v Is Boolean AndAlso Not v Then W.WS.PageSetup.FitToPages(CInt(Wide), CInt(Tall)) Else W.WS.PageSetup.Scale = CInt(v)
             End Set
         End Property
     End Class
 
     Public Class HPageBreaks
-        Friend WS As Worksheet
+        Friend W As Worksheet
         ' Excel breaks above Before; ClosedXML breaks below the row it is given.
         Public Sub Add(Before As Object)
-            WS.WS.PageSetup.AddHorizontalPageBreak(CType(Before, Range).R1 - 1)
+            W.WS.PageSetup.AddHorizontalPageBreak(CType(Before, Range).R1 - 1)
         End Sub
     End Class
 

@@ -7,20 +7,19 @@ Namespace Global.MYOB.AccountRight.SDK
     Public Interface IApiConfiguration
         ReadOnly Property ApiBaseUrl As String
         ReadOnly Property ClientId As String
-        ReadOnly Property ClientSecret As String
         ReadOnly Property RedirectUrl As String
     End Interface
 
     Public Class ApiConfiguration
         Implements IApiConfiguration
-        Private ReadOnly _base, _id, _secret, _redirect As String
+        Private ReadOnly _base, _id, _redirect As String
 
         Public Sub New(apiBaseUrl As String)
             _base = apiBaseUrl
         End Sub
 
         Public Sub New(clientId As String, clientSecret As String, redirectUrl As String, Optional apiBaseUrl As String = "https://api.myob.com/accountright")
-            _id = clientId : _secret = clientSecret : _redirect = redirectUrl : _base = apiBaseUrl
+            _id = clientId : _redirect = redirectUrl : _base = apiBaseUrl
         End Sub
 
         Public ReadOnly Property ApiBaseUrl As String Implements IApiConfiguration.ApiBaseUrl
@@ -31,11 +30,6 @@ Namespace Global.MYOB.AccountRight.SDK
         Public ReadOnly Property ClientId As String Implements IApiConfiguration.ClientId
             Get
                 Return _id
-            End Get
-        End Property
-        Public ReadOnly Property ClientSecret As String Implements IApiConfiguration.ClientSecret
-            Get
-                Return _secret
             End Get
         End Property
         Public ReadOnly Property RedirectUrl As String Implements IApiConfiguration.RedirectUrl
@@ -83,12 +77,10 @@ Namespace Global.MYOB.AccountRight.SDK
 
     Public Class ApiCommunicationException
         Inherits Exception
-        Public ReadOnly Property StatusCode As Net.HttpStatusCode
-        Public ReadOnly Property URI As Uri
         Public ReadOnly Property Errors As IList(Of [Error])
         Public Sub New(message As String, statusCode As Net.HttpStatusCode, uri As Uri, innerException As Net.WebException, listOfErrors As IList(Of [Error]), information As String, requestId As String)
             MyBase.New(message, innerException)
-            Me.StatusCode = statusCode : Me.URI = uri : Errors = listOfErrors
+            Errors = listOfErrors
         End Sub
     End Class
 
@@ -113,7 +105,6 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts
     Public Class CompanyFile
         Public Property Id As Guid
         Public Property Name As String
-        Public Property LibraryPath As String
         Public Property ProductVersion As String
         Public Property ProductLevel As ProductLevel
         Public Property Uri As Uri
@@ -241,7 +232,7 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger
         Public Property StartDate As DateTime?
         Public Property Manager As String
         Public Property IsActive As Boolean?
-        Public Property LinkedCustomer As Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CardLink
+        Public Property LinkedCustomer As Contact.CardLink
     End Class
 
 End Namespace
@@ -327,8 +318,6 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact
 
     Public Class CardLink
         Inherits BaseLink
-        Public Property Name As String
-        Public Property DisplayID As String
     End Class
 
     Public Class CustomerLink
@@ -383,7 +372,7 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts.Version2.Inventory
     End Class
 
     Public Class RestockingInformation
-        Public Property Supplier As Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.SupplierLink
+        Public Property Supplier As Contact.SupplierLink
     End Class
 
     Public Class ItemPriceMatrix
@@ -408,8 +397,6 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts.Version2.Inventory
 
     Public Class ItemLink
         Inherits BaseLink
-        Public Property Number As String
-        Public Property Name As String
     End Class
 
 End Namespace
@@ -442,7 +429,7 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts.Version2.Sale
     Public Class Sale
         Inherits BaseEntity
         Private _date As DateTime
-        Private _customer As Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CardLink = New Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CustomerLink
+        Private _customer As Contact.CardLink = New Contact.CustomerLink
         Public Property Number As String
         ' Dates are served at midnight.
         Public Property [Date] As DateTime
@@ -455,16 +442,12 @@ Namespace Global.MYOB.AccountRight.SDK.Contracts.Version2.Sale
         End Property
         Public Property CustomerPurchaseOrderNumber As String
         ' The customer is always a CustomerLink (the program casts it to one).
-        Public Property Customer As Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CardLink
+        Public Property Customer As Contact.CardLink
             Get
                 Return _customer
             End Get
-            Set(value As Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CardLink)
-                If value Is Nothing OrElse TypeOf value Is Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CustomerLink Then
-                    _customer = If(value, New Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CustomerLink)
-                Else
-                    _customer = New Global.MYOB.AccountRight.SDK.Contracts.Version2.Contact.CustomerLink With {.UID = value.UID, .Name = value.Name, .DisplayID = value.DisplayID}
-                End If
+            Set(value As Contact.CardLink)
+                _customer = If(TypeOf value Is Contact.CustomerLink, value, New Contact.CustomerLink With {.UID = If(value Is Nothing, Nothing, value.UID)})
             End Set
         End Property
         Public Property PromisedDate As DateTime?
