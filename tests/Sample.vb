@@ -1,0 +1,25 @@
+Imports GroupStatements2
+Imports MYOB.AccountRight.SDK
+Imports MYOB.AccountRight.SDK.Services
+
+''' <summary>
+''' Starts the program's modules and connects to the sample company file the way DataSource does.
+''' </summary>
+Friend Module Sample
+    Public Const CompanyName As String = "Kauri Coast Foods Ltd"
+
+    Public Function Connect(Optional password As String = "") As Boolean
+        AMod1_Startup()
+        APILocation = "L"
+        APIConfig = New ApiConfiguration("http://localhost" & PortNumber & "/accountright")
+        APICompanyFileService = New CompanyFileService(APIConfig, Nothing, Nothing)
+        APIDataFile = APICompanyFileService.GetRange()(0)
+        APIUserID = "Administrator"
+        APIPassword = password
+        APICredentials = New CompanyFileCredentials(APIUserID, APIPassword)
+        Using New Dialogs()
+            GroupStatements2.My.MyProject.Forms.DataSource.MakeAPIConnection(GotCompanyInfo)
+        End Using
+        Return GotCompanyInfo
+    End Function
+End Module
