@@ -679,15 +679,14 @@ Module Statement
             Loop
             TotSortSub += 1
             SortSub = TotSortSub
-            ' Card-name and summary layouts key on date and reference only, followed by the index
-            ' at position 63.
-            If PrintCardName Or StatementChoice = "Invoice_Summary" Then
+            ' The summary keys on date and reference only, followed by the index at position 63.
+            If StatementChoice = "Invoice_Summary" Then
                 SortArray(SortSub) = Space(TotSortLen)
                 Mid$(SortArray(SortSub), 1, 6) = sXDate
                 Mid$(SortArray(SortSub), 7, 6) = sCrtRef
                 Mid$(SortArray(SortSub), 63, 5) = sXSub
             Else
-                If StatementFormat <> 2 Then
+                If StatementFormat <> 2 Or PrintCardName Then
                     SortArray(SortSub) = Space(TotSortLen)
                     Mid$(SortArray(SortSub), 1, 20) = Left$(SelectedGroup, 20)
                     ' The Mid$ statement writes at most 30 characters, so longer customer names
