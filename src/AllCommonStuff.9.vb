@@ -69,11 +69,11 @@ Partial Module AllCommonStuff
         PrintCompany2 = 0
         Company1Printed = 0
         Company2Printed = 0
-        ' Repeats until both the address and month flags are set, or TotLines passes 30. It leaves
-        ' at once when PrintCompanyHdr is off, so then no company block, contact lines or title
-        ' are written.
+        ' Repeats until both the address and month flags are set, or TotLines passes 30. When
+        ' PrintCompanyHdr is off it writes only the title and leaves, so no company block or
+        ' contact lines are written.
         Do
-            If Not PrintCompanyHdr Then Exit Do
+            If Not PrintCompanyHdr Then PrintMonth() : Exit Do
             PrintCompany1 = True
             ' Short flags must hold only 0 or -1 (True), since And and Not are bitwise here. Not 1
             ' is -2, which still reads as True, so a flag set to 1 would never read as unset.
@@ -288,8 +288,7 @@ SkipStHdr:
 
             Else
                 XLWS.Range(XLWS.Cells(XLRow, MonthCol), XLWS.Cells(XLRow, MonthCol)).BorderAround2(LineStyle:=XlLineStyle.xlContinuous, colorindex:=XlColorIndex.xlColorIndexAutomatic, Weight:=XlBorderWeight.xlThin)
-                ' Formats 4 and 5 end the period at ReportDate rather than sToDate.
-                XLWS.Cells(XLRow, MonthCol).Value = "For the Period " & sFromDate & " to " & ReportDate
+                XLWS.Cells(XLRow, MonthCol).Value = "For the Period " & ReportDate
                 XLRow += 1
 
             End If
@@ -310,7 +309,7 @@ SkipStHdr:
 
             Else
                 XLWS.Range(XLWS.Cells(XLRow, MonthCol), XLWS.Cells(XLRow, MonthCol)).BorderAround2(LineStyle:=XlLineStyle.xlContinuous, colorindex:=XlColorIndex.xlColorIndexAutomatic, Weight:=XlBorderWeight.xlThin)
-                XLWS.Cells(XLRow, MonthCol).Value = "For the Period " & sFromDate & " to " & ReportDate
+                XLWS.Cells(XLRow, MonthCol).Value = "For the Period " & ReportDate
                 XLRow += 1
 
             End If

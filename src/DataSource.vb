@@ -41,6 +41,8 @@ Public Class DataSource
         LstFiles.Items.Clear()
         Files = Nothing
         TxtServer.Enabled = OptNetwork.Checked
+        ' A network location is listed once its server name is given.
+        If OptNetwork.Checked And TxtServer.Text = "" Then Exit Sub
         Try
             Select Case LocationCode()
                 Case "L"

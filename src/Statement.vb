@@ -116,6 +116,7 @@ Module Statement
         OpeningBal = 0
         PageNbr = 0
         PrnCopies = 0
+        PrtCancelled = 0
         ShowPrtDialog = True
         SomethingPrinted = 0
         Total = 0
@@ -178,12 +179,13 @@ Module Statement
         PrintToPrinter = 0
         PrintToFile = -1
         If CompanySerialNumber = "644628069105" Then QuateLorsFlag = -1
-        AnyDateRange = True
+        DateRangeMth.AnyDateRange = True
         If StatementDateOnly = 0 Then
-            OnlyToNeeded = False
+            DateRangeMth.OnlyToNeeded = False
         Else
-            OnlyToNeeded = True
+            DateRangeMth.OnlyToNeeded = True
         End If
+        DateRange.OnlyToNeeded = DateRangeMth.OnlyToNeeded
         If DatefromKeys = 0 Then
             DateRangeMth.ShowDialog()
             If ExitOkay = 0 Then
@@ -1403,10 +1405,10 @@ ErrorHandler:
                         xlContinuous, Weight:=xlThin)
                 End If
                 ' Headings run oldest to newest from left to right, matching the order DoAgeing
-                ' fills the boxes. LstMthPd - 2 must be a valid index into Mths.
-                sBox4Hdg = "Pre-" & Mths(LstMthPd - 2)
-                sBox3Hdg = Mths(LstMthPd - 2)
-                sBox2Hdg = Mths(LstMthPd - 1)
+                ' fills the boxes. The months before LstMthPd wrap from January back to December.
+                sBox4Hdg = "Pre-" & Mths((LstMthPd + 9) Mod 12 + 1)
+                sBox3Hdg = Mths((LstMthPd + 9) Mod 12 + 1)
+                sBox2Hdg = Mths((LstMthPd + 10) Mod 12 + 1)
                 sBox1Hdg = Mths(LstMthPd)
 
                 sBox4Hdg = RJustSpace(sBox4Hdg, NbrWdth)

@@ -164,13 +164,14 @@ Partial Module XMLInvoices
             XMLRunMode = "Test"
         End If
 
-        AnyDateRange = -1
+        DateRangeMth.AnyDateRange = -1
 
         If StatementDateOnly Then                   'This is set in the ADP file (PublicSub) 
-            OnlyToNeeded = True
+            DateRangeMth.OnlyToNeeded = True
         Else
-            OnlyToNeeded = 0
+            DateRangeMth.OnlyToNeeded = 0
         End If
+        DateRange.OnlyToNeeded = DateRangeMth.OnlyToNeeded
 
         If DatefromKeys Then
             DateRange.ShowDialog()

@@ -140,7 +140,7 @@ Partial Module XMLInvoices
             ' HeadOfficeText, ignoring case, sets the status. A card with neither keeps an empty
             ' status but is still copied.
             For ListSub = 1 To TotListSub
-                If CustomListNbr(ListSub) = StoreBoxNbr And CustomListID(ListSub) = XListID Then
+                If CustomListNbr(ListSub) = StoreBoxNbr And ListSub = XListID Then
                     ' Merchant is tested first, so if HeadOfficeText is itself "Merchant" the card
                     ' is marked M, not HO.
                     If UCase(CustomListText(ListSub)) = "MERCHANT" Then

@@ -41,7 +41,7 @@ Namespace Global.Microsoft.Web.WebView2.WinForms
 
         Private Sub Navigated()
             Dim redirect As String = Global.System.Web.HttpUtility.ParseQueryString(_source.Query)("redirect_uri")
-            If _source.AbsolutePath.EndsWith("/authorize") AndAlso redirect <> "" Then
+            If _source.AbsolutePath.TrimEnd("/"c).EndsWith("/authorize") AndAlso redirect <> "" Then
                 _source = New Uri(redirect & "?code=" & Guid.NewGuid().ToString("N") & "&scope=CompanyFile")
             End If
             RaiseEvent NavigationCompleted(Me, New Core.CoreWebView2NavigationCompletedEventArgs())
