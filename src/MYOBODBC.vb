@@ -391,6 +391,7 @@ Module MYOBODBC
 
    Public Sub ReadTaxCodes(ByRef TotLinkedTaxSub As Short)
       MaxLinkedTaxSub = 20
+      TotLinkedTaxSub = 0
 
       ReDim LinkedGSTCodeUID(MaxLinkedTaxSub)
       ReDim LinkedGSTCode(MaxLinkedTaxSub)
