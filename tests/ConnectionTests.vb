@@ -46,7 +46,10 @@ Public Class ConnectionTests
 
     <Fact>
     Public Sub CompanyInformationIsReadFromTheSampleFile()
+        ' Connected twice, as File > Open does again: the tax codes are read anew, not added on.
         Assert.True(Connect())
+        Assert.True(Connect())
+        Assert.Equal(4S, TotLinkedTaxSub)
         Assert.Equal(CompanyName, ReportCompany)
         Assert.NotEqual("", Address(1))
         Assert.Equal("94-512-306", GSTRegistrationNumber)
