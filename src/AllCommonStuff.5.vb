@@ -463,7 +463,7 @@ Partial Module AllCommonStuff
         If InStr(UCase(NewOutName), "CSV") Then
             OneReport.CDLSave.FilterIndex = 2
         End If
-        OneReport.CDLSave.ShowDialog()
+        If OneReport.CDLSave.ShowDialog() = DialogResult.Cancel Then GoTo L0
 
         sOldOutPath = OneReport.CDLSave.FileName
 

@@ -14,13 +14,6 @@ Public Class DateRange
     Public ToDateX As String
     Public StartFinancialYear As String
     Public EndFinancialYear As String
-    ''' <summary>
-    ''' Only a To date is asked for. Statements and Invoices set the global OnlyToNeeded (from
-    ''' StatementDateOnly), not this form's field, so both are honoured.
-    ''' </summary>
-    Private Function ToOnly() As Boolean
-        Return OnlyToNeeded <> 0 Or AllCommonStuff.OnlyToNeeded <> 0
-    End Function
     Private Sub DateRange_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim sFmt As String = "MM/dd/yyyy"
         If AllCommonStuff.WinDateFormat = "DMY" Then sFmt = "dd/MM/yyyy"
@@ -31,7 +24,7 @@ Public Class DateRange
         If FromDateX = "" Then FromDateX = Today.AddDays(1 - Today.Day).ToString(sFmt, Globalization.CultureInfo.InvariantCulture)
         TxtFrom.Text = FromDateX
         TxtTo.Text = ToDateX
-        TxtFrom.Enabled = Not ToOnly()
+        TxtFrom.Enabled = OnlyToNeeded = 0
         Label2.Text = "Enter the dates as " & LCase(sFmt)
     End Sub
     ''' <summary>
@@ -64,14 +57,14 @@ Public Class DateRange
         Dim LastMth, EndYear, StartYear As Short
         Dim sFirst, sLast, sDay As String
 
-        If Not ToOnly() AndAlso Not TypedDate(sFrom) Then TxtFrom.Focus() : Exit Sub
+        If OnlyToNeeded = 0 AndAlso Not TypedDate(sFrom) Then TxtFrom.Focus() : Exit Sub
         If Not TypedDate(sTo) Then TxtTo.Focus() : Exit Sub
-        If Not ToOnly() AndAlso YMD(sFrom) > YMD(sTo) Then
+        If OnlyToNeeded = 0 AndAlso YMD(sFrom) > YMD(sTo) Then
             AllCommonStuff.iMsgR = MsgBox("The From date is after the To date", MsgBoxStyle.Critical, "Bad Date")
             TxtFrom.Focus()
             Exit Sub
         End If
-        If Not ToOnly() Then FromDateX = sFrom
+        If OnlyToNeeded = 0 Then FromDateX = sFrom
         ToDateX = sTo
 
         ' Every year divisible by 4 counts as leap, as in DateRangeMth. MthDays(2) is set for the

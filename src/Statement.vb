@@ -114,6 +114,7 @@ Module Statement
         NbrWdth = 11
         NoMore = 0
         OpeningBal = 0
+        OutputFileType = ""
         PageNbr = 0
         PrnCopies = 0
         PrtCancelled = 0

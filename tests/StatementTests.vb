@@ -19,6 +19,7 @@ Public Class StatementTests
                    If d.TxtFrom.Enabled Then d.TxtFrom.Text = fromDate
                    d.TxtTo.Text = toDate
                    d.CmdOkay.PerformClick()
+                   If d.Visible Then d.Cancel.PerformClick()
                End Sub
     End Function
 
@@ -64,9 +65,8 @@ Public Class StatementTests
     Public Sub DatesChosenInTheDialogsBecomeTheReportDates()
         Prefer()
         Dim fromShown As Boolean = True
-        Dim cancelAtGroup = Dialogs.Click("Cancel")
-        ' Typed dates with any separator and a two-digit year.
-        Using New Dialogs(Dialogs.Click("OK"), Dates("1/9/26", "30.11.2026"), cancelAtGroup)
+        ' Typed dates with any separator and a two-digit year; the group dialog, left unanswered, is closed.
+        Using New Dialogs(Dialogs.Click("OK"), Dates("1/9/26", "30.11.2026"))
             Statements("STATEMENT")
         End Using
         Assert.Equal("01/09/2026 to 30/11/2026", ReportDate)
@@ -77,7 +77,7 @@ Public Class StatementTests
         Using New Dialogs(Dialogs.Click("OK"), Sub(f)
                                                    fromShown = CType(f, DateRange).TxtFrom.Enabled
                                                    Dates("", "31/1/27")(f)
-                                               End Sub, cancelAtGroup)
+                                               End Sub)
             Statements("STATEMENT")
         End Using
         Assert.False(fromShown)
@@ -90,7 +90,7 @@ Public Class StatementTests
                                                    d.CmbFinYear.SelectedIndex = 1 : d.FromMth.SelectedIndex = 9 : d.ToMth.SelectedIndex = 8
                                                    d.CmdOkay.PerformClick()
                                                    If d.Visible Then d.Cancel.PerformClick()
-                                               End Sub, cancelAtGroup)
+                                               End Sub)
             Statements("STATEMENT")
         End Using
         Assert.Equal("01/01/2026 to 31/12/2026", ReportDate)
