@@ -28,7 +28,10 @@ Friend Class Dialogs
                 Seen.Add(f.Text & ": " & TextOf(f))
                 ' Posted, so that a dialog the answer opens in turn is answered too.
                 Dim answer As Action(Of Form) = If(Answers.Count > 0, Answers.Dequeue(), Sub(d) d.Close())
-                f.BeginInvoke(New Action(Sub() answer(f)))
+                f.BeginInvoke(New Action(Sub()
+                                             answer(f)
+                                             If Not f.Visible Then Handled.Remove(f)
+                                         End Sub))
                 Exit For
             End If
         Next

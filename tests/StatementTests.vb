@@ -97,7 +97,7 @@ Public Class StatementTests
     End Sub
 
     <Fact>
-    Public Sub AgeingBoxesFollowTheMonthsBeforeTheStatementDate()
+    Public Sub AgeingBoxesFollowTheMonthsBeforeTheStatementDateAndTheBottomTextFollowsThem()
         Prefer()
         InvoiceStatus = 2
         ' As after an earlier run that stopped at the Demo limit.
@@ -108,11 +108,25 @@ Public Class StatementTests
                                               t.LstGroup.SetItemChecked(0, True)
                                               t.Exit_Renamed.PerformClick()
                                           End Sub
+        ' The bottom text is typed in Preferences > Text; a Cancel there keeps it.
+        PrintText = -1
+        Dim bottomText As Action(Of Form) = Sub(f)
+                                                CType(f, TextEntry).TxtBottom.Text = "Paid with thanks"
+                                                CType(f, TextEntry).CmdOK.PerformClick()
+                                            End Sub
+        Using New Dialogs(bottomText, Sub(f)
+                                          CType(f, TextEntry).TxtBottom.Text = "Discarded"
+                                          CType(f, TextEntry).CmdCancel.PerformClick()
+                                      End Sub)
+            GroupStatements2.My.MyProject.Forms.TextEntry.ShowDialog()
+            GroupStatements2.My.MyProject.Forms.TextEntry.ShowDialog()
+        End Using
         ' One store, so no Demo limit; the statement ends in January.
         Dim sheet = Statement("01/09/2026", "31/01/2027", New List(Of String), onlyFirst, Dialogs.Click("Yes"))
         Dim r As Integer = RowOf(sheet, "BALANCE")
         Assert.Equal({"Pre-Nov", "Nov", "Dec", "Jan"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(r, c).GetString().Trim()))
         Assert.Equal({4132.55, 1147.29, 1519.1, 0, 6798.94}, Enumerable.Range(1, 5).Select(Function(c) sheet.Cell(r + 1, c).GetDouble()))
+        Assert.Equal("Paid with thanks", sheet.Cell(r + 2, 3).GetString())
     End Sub
 
     <Fact>
