@@ -154,7 +154,7 @@ L0:
     ''' Keeps letters, digits, space and the listed symbols. "%" is kept only when PercentSignOkay
     ''' is set before the call.
     ''' </summary>
-    Public Sub StripSpecial(ByVal sChr As Object)
+    Public Sub StripSpecial(ByRef sChr As Object)
         sTemp = sChr
         sChr = ""
 

@@ -124,7 +124,7 @@ Friend Class FilterInvoiceOutput
     End Sub
 
     Private Sub FilterInvoiceOutput_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyCode = Keys.Escape Then Me.Close()
+        If e.KeyCode = Keys.Escape Then Cancel.PerformClick()
         If e.KeyCode = Keys.F1 Then
             OneReport.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)

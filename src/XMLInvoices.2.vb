@@ -581,6 +581,8 @@ Partial Module XMLInvoices
         '   Get Email subject address
         '*********************************************************************************************
         If SendEmail Then
+            ' Cleared so that a subject found for an earlier group is not used for this one.
+            EmailSubjectText = ""
             sTxt = AryCustNotes(HeadOfficeSub)
             ' The notes must contain "EMAIL SUBJECT" in any case. The subject is the text between
             ' the first two double quotes anywhere in the notes, not necessarily after that

@@ -260,17 +260,20 @@ Partial Module XMLInvoices
 
         'To create the file name XML.
         'It won't overwrite and existing file
-        If XMLRunMode = "Live" Then
-            sXFile = "INV_LIVE_"
-        Else
-            sXFile = "INV_TEST_"
-        End If
+        ' While the name is taken in XMLOutputPathName it is built again, until the next second.
+        Do
+            If XMLRunMode = "Live" Then
+                sXFile = "INV_LIVE_"
+            Else
+                sXFile = "INV_TEST_"
+            End If
 
-        ' DateString is "MM-dd-yyyy" and TimeString is "HH:mm:ss", so these Mid positions depend
-        ' on that layout. The name changes once per second and has no extension.
-        sXFile = sXFile & Mid(DateString, 7, 4) & Mid(DateString, 1, 2) & Mid(DateString, 4, 2) 'YYYYMMDD
+            ' DateString is "MM-dd-yyyy" and TimeString is "HH:mm:ss", so these Mid positions
+            ' depend on that layout. The name changes once per second and has no extension.
+            sXFile = sXFile & Mid(DateString, 7, 4) & Mid(DateString, 1, 2) & Mid(DateString, 4, 2) 'YYYYMMDD
 
-        sXFile = sXFile & "T" & Mid(TimeString, 1, 2) & Mid(TimeString, 4, 2) & Mid(TimeString, 7, 2) 'hhmmss
+            sXFile = sXFile & "T" & Mid(TimeString, 1, 2) & Mid(TimeString, 4, 2) & Mid(TimeString, 7, 2) 'hhmmss
+        Loop While My.Computer.FileSystem.FileExists(XMLOutputPathName & sXFile & ".XML")
 
     End Sub
 
