@@ -46,6 +46,8 @@ Namespace Global.Microsoft.Office.Interop.Outlook
                 Using client As New SmtpClient With {.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory, .PickupDirectoryLocation = outbox}
                     client.Send(message)
                 End Using
+                ' Mono's MailMessage does not dispose its attachments, which would keep the files open.
+                message.Attachments.Dispose()
             End Using
         End Sub
     End Class
