@@ -121,7 +121,7 @@ Partial Module AllCommonStuff
         High = StartElement + NumOfElements - 1
 StartSort:
         ' The pivot is copied by value, so swaps during the scan do not move it.
-        Pivot = SortArray((High + Low) \ 2)
+        Pivot = SortArray(Low + (High - Low) \ 2)
         '       Start Quicksort algorithm
         '       Initialise Forward scan
         '       To start at low of array
@@ -277,6 +277,7 @@ err_WinVer: 'Back to the caller
 
     End Function
     Public Sub OpenExcelFile(ByRef XLAPP, ByRef XLWB, ByRef XLWS, ByRef sX)
+        Dim SetupFailed As Boolean
         On Error GoTo err_OpenExcelFile
         ' Stays 0 until the workbook and sheet have been set up.
         ExcelFileOpen = 0
@@ -291,7 +292,7 @@ err_WinVer: 'Back to the caller
         If CompanySerialNumber = "617957909600" Then
             XLWS.Range("A1", "Z200").Font.Size = 12
         End If
-        ExcelFileOpen = -1
+        If Not SetupFailed Then ExcelFileOpen = -1
         Exit Sub
         '   Errors are returned to here
 err_OpenExcelFile:
@@ -301,12 +302,14 @@ err_OpenExcelFile:
         End Select
         sHdg = "Opening Excel file"
         iMsgR = MsgBox(sTxt, 0, sHdg)
+        SetupFailed = True
         ' Execution continues after the failed step, so later lines still run against whatever
         ' objects exist.
         Resume Next
 
     End Sub
     Public Sub CloseOutputFile(ByRef XLAPP As Object, ByRef XLWB As Object, ByRef XLWS As Object, ByRef OutputFilePath As String, ByRef OutputFileName As String, ByRef iRslt As Int16)
+        Dim SaveFailed As Boolean
         On Error GoTo err_CloseOutputFile
         Dim OutputFile As Excel.Workbook
         OutputFile = XLWB
@@ -365,7 +368,7 @@ err_OpenExcelFile:
         XLAPP = Nothing
 
         ExcelFileOpen = 0
-        iRslt = -1
+        If Not SaveFailed Then iRslt = -1
         ' For PDF, PRINTER and PREVIEW the saved workbook was only an intermediate file, so it is
         ' removed.
         If OutputFileAction <> "EXCEL" Then
@@ -386,6 +389,7 @@ err_CloseOutputFile:
         sHdg = "Saving Excel file"
         iMsgR = MsgBox(sTxt, 0, sHdg)
         ExcelFile = 0
+        SaveFailed = True
         Resume Next
 
     End Sub
@@ -422,7 +426,7 @@ err_CloseOutputFile:
                 sX = sX & "Folder         " & OutputFilePath & vbCrLf & vbCrLf
                 iMsgR = MsgBox(sX, 0, "Data File Created")
             End If
-            If (OutputFileAction = "EXCEL") And SomethingPrinted Then
+            If (OutputFileAction = "EXCEL") And iRslt And SomethingPrinted Then
                 ' The earlier Excel instance was quit, so a new one is started to show the saved
                 ' file.
                 XLAPP = New Excel.Application
@@ -431,7 +435,7 @@ err_CloseOutputFile:
                 XLAPP.Visible = True
             End If
             ' Opens the PDF with whatever program Windows has associated with that file type.
-            If (OutputFileAction = "PDF") And SomethingPrinted Then Process.Start(OutputFilePath & OutputFileName)
+            If (OutputFileAction = "PDF") And iRslt And SomethingPrinted Then Process.Start(OutputFilePath & OutputFileName)
         End If
 
     End Sub

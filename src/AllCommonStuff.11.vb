@@ -80,7 +80,7 @@ Partial Module AllCommonStuff
         PrintLine(1, "NoHeadingsRqd=" & NoHeadingsRqd)
         PrintLine(1, "ODBCMode=" & DataSource.ODBCMode)
         PrintLine(1, "ODBCUserID=" & DataSource.ODBCUserID)
-        PrintLine(1, "ODBCPassword=" & DataSource.ODBCPassword)
+        PrintLine(1, "ODBCPassword=" & NewPassword)
         PrintLine(1, "ODBCDataFile=" & DataSource.ODBCDataFile)
         PrintLine(1, "ODBCProduct=" & DataSource.ODBCProduct)
         PrintLine(1, "ODBCDriver=" & DataSource.ODBCDriver)

@@ -88,7 +88,7 @@ Partial Module AllCommonStuff
 
         If Key = "ODBCMode" Then DataSource.ODBCMode = Value 'live or demo
         If Key = "ODBCUserID" Then DataSource.ODBCUserID = Value 'usual word (lowercase)
-        If Key = "ODBCPassword" Then DataSource.ODBCPassword = Value
+        If Key = "ODBCPassword" Then DataSource.ODBCPassword = MYOBODBC.Decrypt(Value)
         If Key = "ODBCDataFile" Then DataSource.ODBCDataFile = Value
         If Key = "ODBCProduct" Then DataSource.ODBCProduct = Value
         If Key = "ODBCDriver" Then DataSource.ODBCDriver = Value

@@ -299,6 +299,7 @@ Partial Module AllCommonStuff
         sM = Mths(M)
 
         sD = Mid(cX, 1, 2)
+        If WinDateFormat <> "DMY" Then sD = Mid(cX, 4, 2)
 
         ' The hour has two digits when the first ":" is three places after the space, otherwise
         ' one. Example "25/03/2024 9:05:00": the space is at 11 and the colon at 13, so sT = "9" &

@@ -164,6 +164,8 @@ Partial Module AllCommonStuff
         iDpt = InStr(FmtStr, ".")
         If iDpt = 0 Then
             iN3 = 3
+        Else
+            iN3 = iDpt + 2 - Len(FmtStr)
         End If
 
         If Left(FmtStr, 1) = "-" Then
@@ -176,8 +178,9 @@ Partial Module AllCommonStuff
             FmtStr = "" 'Get final Result here
         End If
         iNbrCommas = 0
-        ' Thresholds count the whole string after the sign and assume exactly two digits after a
-        ' point. iN3 shifts them by three for whole numbers. Example: "1234567.89" (10 chars)
+        ' Thresholds count the whole string after the sign as if two digits followed the point.
+        ' iN3 shifts them by the difference: three for whole numbers, one less for each decimal
+        ' past two. Example: "1234567.89" (10 chars)
         ' takes "1," at the 10 test, leaving "234567.89" (9 chars), which takes "234,", giving
         ' "1,234,567.89". At most two commas are inserted.
         If Len(sX) = 12 - iN3 Then 'Can only deal with ONE comma
@@ -360,6 +363,7 @@ Partial Module AllCommonStuff
             ' are not range checked.
             If Asc(C) < 45 Or Asc(C) > 57 Then BadDate = -1
         Next I
+        If SecondSlash = 0 Then BadDate = -1
         If Not BadDate Then
             ' Needs at least two separators; if there are more, the last one is taken as the
             ' second. Example: "5.3.24" becomes "05/03/2024".
@@ -412,7 +416,7 @@ Partial Module AllCommonStuff
             If Asc(C) < 45 Or Asc(C) > 57 Then BadDate = -1
         Next I
         If Not BadDate Then
-            sX = Format(sX, "mm/dd/yyyy")
+            sX = Format(CDate(sX), "MM/dd/yyyy")
         Else
             sX = "Error in Date" & vbCr & vbLf
             sX = sX & vbCr & vbLf & "The format should be mm/dd/yyyy" & vbCr & vbLf

@@ -12,6 +12,8 @@ Partial Module AllCommonStuff
 
 
     Public Sub StatementHeader()
+        ' The page starts at the row the heading is asked for.
+        Dim PageTopRow As Integer = XLRow
 
 
         ' Formats 4 and 5 move the title, GST and page number to column E and raise MonthLine to
@@ -229,9 +231,9 @@ SkipHdrs:
 
 SkipStHdr:
         XLRow += 1
-        ' TotLines is set to the next free row rather than a count, so later checks compare it
-        ' with row numbers.
-        TotLines = XLRow
+        ' TotLines is set to the next free row counted from the top of this page, so later checks
+        ' compare it with PtrtLines on every page.
+        TotLines = XLRow - PageTopRow + 1
         NeedHdg = 0
 
         If StatementFormat < 4 Then
@@ -320,7 +322,7 @@ SkipStHdr:
         TextPrinted = True
     End Sub
 
-    Public Sub GetExcelFileName(ByVal ExitOkay)
+    Public Sub GetExcelFileName(ByRef ExitOkay)
         ExitOkay = True
         OutputFileType = "EXCEL"
         Dim ptrPassing As Boolean

@@ -174,6 +174,7 @@ Module CommonRoutines
 
         Catch ex As Exception
             sX = "No Custom Lists found"
+            ReadingDBase.Close()
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
@@ -644,7 +645,7 @@ TheNext:
         Dim XBuy As String = "", XSell As String = "", XInventoried As String = "", XCMType As String = "", XSellUnit As String = ""
 
         'done at start of program, so can be called again during analysis or other programs
-        TotItemSub = 0 : MaxItemSub = 0 : RecCount = 0
+        TotItemSub = 0 : MaxItemSub = 0 : RecCount = 0 : Okay = True
 
         ' The item per-box counters restart only while the item lists are still to be built.
         If CustomListsItemLoaded = False And NeedCustomLists = True Then
@@ -689,6 +690,8 @@ TheNext:
 
         Catch ex As Exception
             sX = "No Inventory Items found"
+            ReadingDBase.Close()
+            iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
         End Try
@@ -734,7 +737,7 @@ TheNext:
                 XSellingPrice = CDec(ActiveItem.BaseSellingPrice) 'back to unit selling price !! (was Total value of item for FY start)
 
                 Try
-                    If ActiveItem.SellingDetails.IsTaxInclusive = True Then sInclusive = "Y"
+                    sInclusive = "" : If ActiveItem.SellingDetails.IsTaxInclusive = True Then sInclusive = "Y"
                 Catch ex As Exception
                     sInclusive = ""
                 End Try
@@ -882,7 +885,7 @@ TheNext:
             If FullItemsHaveBeenRead = False Then
 TryAgain:
                 ReadItemsByID(MaxItemSub, TotItemSub, ActiveOnly)       'reset one more time
-                If EscapeKeyPressed = True Or ExitOkay = False Then Exit Sub
+                If EscapeKeyPressed = True Or Okay = False Then Exit Sub
                 If TimeOutError = True Then
                     GoTo TryAgain
                 End If

@@ -499,6 +499,7 @@ Module DataTransfer
         ReDim ItemField2(MaxItemSub)
         ReDim ItemField3(MaxItemSub)
         ReDim ItemLocation(MaxItemSub)
+        ReDim ItemInvAcCode(MaxItemSub), ItemIncAcCode(MaxItemSub), ItemCOSAcCode(MaxItemSub), ItemExpAcCode(MaxItemSub), ItemList1Text(MaxItemSub), ItemList2Text(MaxItemSub), ItemList3Text(MaxItemSub), ItemFound(MaxItemSub)
     End Sub
 #End Region
 
@@ -677,6 +678,7 @@ Module DataTransfer
     ''' arrays keep 2 as their first bound to match the growth step above.
     ''' </summary>
     Private Sub ResetMainCrdArrays(ByRef MaxMainCrdSub As Short)
+        ReDim MainCrdUID(MaxMainCrdSub), MainCrdDisplayID(MaxMainCrdSub), MainCrdIndividual(MaxMainCrdSub), MainCrdNotes(MaxMainCrdSub), MainCrdBalFwd(MaxMainCrdSub)
         ReDim MainCrdIdentifiers(MaxMainCrdSub)
         ReDim MainCrdName(MaxMainCrdSub)
         ReDim MainCrdLastName(MaxMainCrdSub)

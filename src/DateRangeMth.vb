@@ -79,9 +79,9 @@ Friend Class DateRangeMth
 
                 If (ToMonth >= 1) And (ToMonth <= LastMth) Then
                     TwelveMonthYear = FromYear
-                    ' With FirstMonth 1 every month passes the test above; a To month earlier than
-                    ' the From month means the twelve months began the calendar year before.
-                    If AllCommonStuff.FirstMonth = 1 And FromMonth > ToMonth Then
+                    ' A From month in the same part of the year as the To month and later than it
+                    ' means the twelve months began the calendar year before.
+                    If FromMonth <= LastMth And FromMonth > ToMonth Then
                         ToYear = ToYear - 1
                     End If
                 Else
@@ -148,7 +148,7 @@ Friend Class DateRangeMth
         'OK so if our dates are okay ...
         'put together the starting date ...
         If AllCommonStuff.ExitOkay Then
-            ' Every year divisible by 4 counts as leap here. MthDays(2) also feeds the financial
+            ' Every year divisible by 4 counts as leap here. MthDays(2) also feeds the twelve-month
             ' year end day below, and keeps its previous value when ExitOkay is already False.
             If (TwelveMonthYear Mod 4) = 0 Then
                 AllCommonStuff.MthDays(2) = 29
@@ -238,7 +238,7 @@ Friend Class DateRangeMth
             If AllCommonStuff.N > 12 Then AllCommonStuff.N = AllCommonStuff.N - 12
             MonthPart = CStr(AllCommonStuff.N)
             If Len(MonthPart) = 1 Then MonthPart = "0" & MonthPart
-            DayPart = CStr(AllCommonStuff.MthDays(AllCommonStuff.N))
+            DayPart = CStr(Date.DaysInMonth(FromYear, AllCommonStuff.N))
             If AllCommonStuff.WinDateFormat = "DMY" Then
                 EndFinancialYear = DayPart & "/" & MonthPart & "/" & WorkMonth
             Else
@@ -319,6 +319,8 @@ Friend Class DateRangeMth
             ' = 8.
             AllCommonStuff.iNbr = AllCommonStuff.SelectedMonth - AllCommonStuff.FirstMonth
             If AllCommonStuff.iNbr < 0 Then AllCommonStuff.iNbr = AllCommonStuff.iNbr + 12
+            ' In twelve-month mode the To list now starts at the From month.
+            If AnyTwelveMonths <> 0 Then AllCommonStuff.iNbr = (AllCommonStuff.iNbr - FromMth.SelectedIndex + 12) Mod 12
             If OnlyFromNeeded = 0 Then ToMth.Text = CStr(ToMth.Items(AllCommonStuff.iNbr))
         Else
             If OnlyFromNeeded = 0 Then ToMth.Text = CStr(ToMth.Items(0))

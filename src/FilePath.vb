@@ -16,7 +16,7 @@ Friend Class FilePath
         ' A folder already picked in this form takes priority over the stored TargetPath.
         If NewPath <> "" Then
             sIniDir = NewPath
-            sIniFl = TargetFile
+            sIniFl = NewPath & TargetFile
         Else
             sIniDir = TargetPath
             sIniFl = TargetPath & TargetFile

@@ -76,6 +76,7 @@ Module MYOBODBC
          N = PagedCollection.Count
       Catch ex As Exception
          sX = "Invalid Username or Password" & vbCrLf & vbCrLf
+         If ProgressShowing Then Progress.Close() : ProgressShowing = False
          iMsgR = MsgBox(sX)
          Okay = False
          Exit Sub
@@ -253,7 +254,7 @@ Module MYOBODBC
          sX = sX & "Would you like this software to change it now ? " & vbCr
          iMsgR = MsgBox(sX, vbYesNo, "Date Format Error")
          If iMsgR = vbYes Then
-            SetLocaleInfo(lLocale, LOCALE_SSHORTDATE, "mm/dd/yyyy")
+            SetLocaleInfo(lLocale, LOCALE_SSHORTDATE, "MM/dd/yyyy")
             PostMessage(HWND_BROADCAST, WM_SETTINGCHANGE, 0, 0)
          Else
          End If
@@ -376,7 +377,7 @@ Module MYOBODBC
             If InStr(sX, "IncomeAccountFreight") > 0 Then CompanyInfo.LinkedReceivablesFreightAcCode = Result.Account.DisplayID
             If InStr(sX, "ExpenseSalesAccountFreight") > 0 Then CompanyInfo.LinkedPayablesFreightAcCode = Result.Account.DisplayID
             If InStr(sX, "PayingBills") > 0 Then CompanyInfo.LinkedPayablesDepositsAcCode = Result.Account.DisplayID
-            If InStr(sX, "Discounts") > 0 Then CompanyInfo.LinkedPayablesDiscountsAcCode = Result.Account.DisplayID
+            If InStr(sX, "Discounts") > 0 And InStr(sX, "SalesAccountDiscounts") = 0 Then CompanyInfo.LinkedPayablesDiscountsAcCode = Result.Account.DisplayID
             If InStr(sX, "Current") > 0 Then CompanyInfo.LinkedCurrentEarningsAcCode = Result.Account.DisplayID
             If InStr(sX, "Retained") > 0 Then CompanyInfo.LinkedRetainedEarningsAcCode = Result.Account.DisplayID
          Catch ex As Exception

@@ -201,7 +201,7 @@ loc_EndStart:
     ''' "N" shows as online) and 2 the date. Panel 3 is set each second by Timer1.
     ''' </summary>
     Public Sub MainFormPanelUpdate()
-        Call ShowCompany(ReportCompany)
+        Call ShowCompany(Replace(ReportCompany, "&", "&&"))
         sX = My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & My.Application.Info.Version.Build & My.Application.Info.Version.Revision
         StatusBar1.Panels.Item(0).Text = "Group Statements v" & sX
         sX = "Group Statements is "
@@ -252,7 +252,7 @@ loc_EndStart:
         DataSource.ShowDialog()
         LblUser.TextAlign = System.Drawing.ContentAlignment.TopCenter
         LblUser.ForeColor = System.Drawing.Color.Purple
-        LblUser.Text = ReportCompany
+        LblUser.Text = Replace(ReportCompany, "&", "&&")
     End Sub
     Public Sub MnuMyobFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnuMyobFile.Click
         DataSource.ShowDialog()

@@ -32,7 +32,7 @@ Public Class MYOBCloudTokens
                     theseTokens.OAuthResponse = CloudOauth.GetTokens(GetAuthorizationCode(APIConfig, True))
 
                 Catch ex2 As Exception
-                    MsgBox("File authorization error: " + ex2.InnerException.Message, MsgBoxStyle.Critical, "Error")
+                    MsgBox("File authorization error: " + If(ex2.InnerException, ex2).Message, MsgBoxStyle.Critical, "Error")
                     End
                 End Try
 
@@ -45,7 +45,7 @@ Public Class MYOBCloudTokens
                 Threading.Thread.Sleep(1000)
                 theseTokens.OAuthResponse = CloudOauth.RenewTokens(theseTokens.OAuthResponse)
             Catch ex5 As Exception
-                MsgBox("Token refresh error: " + ex5.InnerException.Message, MsgBoxStyle.Critical, "Error")
+                MsgBox("Token refresh error: " + If(ex5.InnerException, ex5).Message, MsgBoxStyle.Critical, "Error")
             End Try
         End If
         ' StartingUp stays set here, so the next call still applies the forced sign-in.

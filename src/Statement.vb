@@ -314,6 +314,7 @@ Module Statement
         Next
 
         Dim AryCustTotal(MaxCustSub) As Decimal
+        Dim AryCustAged(MaxCustSub) As Boolean
         ReDim SortArray(TotGroupSub)
         ' Group sort key is the name cut to 40 characters followed by the 5-digit group index at
         ' 41. After sorting, the index is read back from the right so the full name can be shown.
@@ -330,7 +331,7 @@ Module Statement
             CrtSub = Val(Right(SortArray(I), 5))
             FilterGroupSimple.CmdGroups.Items.Add(New CLstItem(AryGroup(CrtSub), CrtSub))
         Next
-        FilterGroupSimple.CmdGroups.Text = FilterGroupSimple.CmdGroups.Items(0).ToString
+        If TotGroupSub > 0 Then FilterGroupSimple.CmdGroups.Text = FilterGroupSimple.CmdGroups.Items(0).ToString
 
         FilterGroupSimple.ShowDialog()
         If FilterGroupSimple.ExitOkay = 0 Then Exit Sub
@@ -443,14 +444,18 @@ Module Statement
         End If
 
         OpeningBal = 0
-        For ArySub = 1 To TotArySub
-            CustSub = AryCustSub(ArySub)
+        ' Each customer's balance forward is counted once, whether it has invoices or not.
+        For CustSub = 1 To TotCustSub
             If AryCustGroup(CustSub) = SelectedGroup Then
                 OpeningBal = OpeningBal + MainCrdBalFwd(CustSub)
             End If
+            AryCustTotal(CustSub) = MainCrdBalFwd(CustSub)
+        Next
+        For ArySub = 1 To TotArySub
+            CustSub = AryCustSub(ArySub)
             ' AryCustTotal is only tested for non-zero below. It decides which customers are
             ' offered for ticking.
-            AryCustTotal(CustSub) = AryCustTotal(CustSub) + MainCrdBalFwd(CustSub) + AryTotal(ArySub)
+            AryCustTotal(CustSub) = AryCustTotal(CustSub) + AryTotal(ArySub)
         Next
         Okay = 0
         If AutoReport = 0 Then
@@ -708,7 +713,7 @@ Module Statement
             End If
         Next
         ' Start of the date field within the key, which depends on which layout was built above.
-        If StatementFormat = 2 Then
+        If TotSortLen = 37 Then
             DatePosn = 21
         Else
             DatePosn = 51
@@ -725,6 +730,7 @@ Module Statement
 
                 If AryCustGroup(CustSub) <> SelectedGroup Then Continue For
                 If CustSub = HeadOfficeSub And ExcludeHeadOff Then Continue For
+                If Not TBCustSelected(CustSub) Then Continue For
                 If MainCrdBalFwd(CustSub) = 0 Then Continue For
 
                 ' "000000" sorts ahead of every real six-digit date, so a customer's
@@ -915,11 +921,15 @@ Module Statement
                         TotCustLines = 0
 
                         ' Ageing boxes are added once per customer, on that customer's first
-                        ' entry, so the group totals do not double count across several invoices.
-                        TotBox1 = TotBox1 + AryBox1(CrtCustSub)
-                        TotBox2 = TotBox2 + AryBox2(CrtCustSub)
-                        TotBox3 = TotBox3 + AryBox3(CrtCustSub)
-                        TotBox4 = TotBox4 + AryBox4(CrtCustSub)
+                        ' entry, so the group totals do not double count across several invoices,
+                        ' nor when entries sorted by date come back to a customer.
+                        If Not AryCustAged(CrtCustSub) Then
+                            AryCustAged(CrtCustSub) = True
+                            TotBox1 = TotBox1 + AryBox1(CrtCustSub)
+                            TotBox2 = TotBox2 + AryBox2(CrtCustSub)
+                            TotBox3 = TotBox3 + AryBox3(CrtCustSub)
+                            TotBox4 = TotBox4 + AryBox4(CrtCustSub)
+                        End If
 
                         If PrintCardName Then
                             If Not QuateLorsFlag Then
@@ -1354,15 +1364,15 @@ ErrorHandler:
 
         If PrintAgeing And StatementChoice = "Formatted_Statements" Then
 
-            ' Places the ageing block at row PtrtLines - 5 when the page has room. Otherwise it
-            ' starts a new page and uses row 10.
+            ' Places the ageing block at row PtrtLines - 5 of the page when the page has room.
+            ' Otherwise it starts a new page and uses row 10 of that page.
             If TotLines < PtrtLines - 5 Then
-                XLRow = PtrtLines - 5
+                XLRow = XLRow + PtrtLines - 5 - TotLines
             Else
                 NewPage = -1
                 NeedHdg = -1
                 DoNewPage()
-                XLRow = 10
+                XLRow = XLRow + 10 - TotLines
             End If
 
             ' The four box columns sit directly left of BalanceCol. With BalanceCol E, Box4 to
@@ -1464,6 +1474,8 @@ ErrorHandler:
 
                 sX = ReportCompany
                 XLWS.Cells(XLRow, "A").Value = sX
+                XLRow += 1
+                TotLines += 1
 
                 For N = 1 To 5
                     sTxt = "Client" & Address(N)
@@ -1751,7 +1763,7 @@ ErrorHandler:
                     AryInvNo(TotArySub) = sXInvNbr
                     AryOrder(TotArySub) = sXPONbr
                     AryDate(TotArySub) = sXDate
-                    AryDescr(TotArySub) = sXDescr
+                    AryDescr(TotArySub) = sXMemo
                     AryTotal(TotArySub) = TotV
 
                     DoAgeing(sXDate)

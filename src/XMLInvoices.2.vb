@@ -709,7 +709,7 @@ Partial Module XMLInvoices
             CustSub = InvceCustSub(ArySub)
 
             If AryCustGroup(CustSub) <> SelectedGroup Then
-                GoTo BadDataFound
+                Continue For
             End If
 
             If AryCustIdent(CustSub) = "" Then
@@ -1603,6 +1603,7 @@ NextInvoice:
             TotCustLines = TotCustLines + 1
             LinesThisInvoice = LinesThisInvoice + 1
 
+            AmtV = InvceExclSales(CrtSub)
             TotCustVal = TotCustVal + AmtV
             GroupTotalV = GroupTotalV + AmtV
 
@@ -1636,7 +1637,7 @@ WrapUp:
         End If
 
         ' Final flush for the last invoice, which the control break above never reaches.
-        If SomethingPrinted Or XMLCreateFile Then
+        If SomethingPrinted Or (XMLCreateFile And TotSortSub > 0) Then
             'Print final total
             If ProcessingCustomer = True Then
                 '*****************************************************************
@@ -1704,7 +1705,7 @@ WrapUp:
         '***************************************************************************
         '   Send email file
         '***************************************************************************
-        If XMLCreateFile Then
+        If XMLCreateFile And TotSortSub > 0 Then
             ' In per-file mode this sends the last file, closed at 1569. In single-file mode it is
             ' the only email sent.
             If SendEmail Then
