@@ -110,6 +110,8 @@ Partial Module AllCommonStuff
         Dim Stack() As Object
         Dim Reverse As Int16
         Dim StackPtr As Int16
+        ' An empty range has nothing to sort, and its first element may lie past the array.
+        If NumOfElements < 1 Then Exit Sub
         '       Integer can cater for 32k elements
         ReDim Stack(NumOfElements)
         '       Setup pointers For top of stack

@@ -55,6 +55,23 @@ Public Class ConnectionTests
         Assert.Equal("94-512-306", GSTRegistrationNumber)
         Assert.Contains("GST", LinkedGSTCode)
         Assert.Equal("DMY", WinDateFormat)
+        ' The sales discounts account is not taken for the purchase discounts.
+        Dim info = GroupStatements2.My.MyProject.Forms.CompanyInfo
+        Assert.Equal("4-1900", info.LinkedReceivablesDiscountsAcCode)
+        Assert.NotEqual("4-1900", info.LinkedPayablesDiscountsAcCode)
+    End Sub
+
+    <Fact>
+    Public Sub AMonthFirstDateFormatIsMadeMonthDayYearWhenTheUserAgrees()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Assert.True(Connect(answer:=Dialogs.Click("Yes")))
+            Assert.Equal("MM/dd/yyyy", Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern)
+            Assert.Equal("MDY", WinDateFormat)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>

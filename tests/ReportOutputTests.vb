@@ -41,6 +41,18 @@ Public Class ReportOutputTests
     End Sub
 
     <Fact>
+    Public Sub AWorkbookThatCannotBeSavedIsNotReportedAsSaved()
+        OpenExcelFile(XLAPP, XLWB, XLWS, "P")
+        XLWS.Cells(1, "A").Value = "Total"
+        OutputFileAction = "EXCEL"
+        Dim name As String = "report", saved As Short = -1
+        Using New Dialogs()
+            CloseOutputFile(XLAPP, XLWB, XLWS, Folder & "missing/", name, saved)
+        End Using
+        Assert.Equal(0S, saved)
+    End Sub
+
+    <Fact>
     Public Sub ContactDetailsDecideThePhoneAndFaxLineOfAReportHeading()
         Assert.True(Connect())
         RptNo = "INVOICE"

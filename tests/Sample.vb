@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports GroupStatements2
 Imports MYOB.AccountRight.SDK
 Imports MYOB.AccountRight.SDK.Services
@@ -8,7 +9,7 @@ Imports MYOB.AccountRight.SDK.Services
 Friend Module Sample
     Public Const CompanyName As String = "Kauri Coast Foods Ltd"
 
-    Public Function Connect(Optional password As String = "") As Boolean
+    Public Function Connect(Optional password As String = "", Optional answer As Action(Of Form) = Nothing) As Boolean
         AMod1_Startup()
         APILocation = "L"
         APIConfig = New ApiConfiguration("http://localhost" & PortNumber & "/accountright")
@@ -17,7 +18,7 @@ Friend Module Sample
         APIUserID = "Administrator"
         APIPassword = password
         APICredentials = New CompanyFileCredentials(APIUserID, APIPassword)
-        Using New Dialogs()
+        Using If(answer Is Nothing, New Dialogs(), New Dialogs(answer))
             GroupStatements2.My.MyProject.Forms.DataSource.MakeAPIConnection(GotCompanyInfo)
         End Using
         Return GotCompanyInfo

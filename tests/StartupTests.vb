@@ -15,9 +15,13 @@ Public Class StartupTests
         HeadingFont = 14
         StatementFormat = 3
         APIUserID = "Clerk"
+        GroupStatements2.My.MyProject.Forms.Preferences.RetainPW = -1
+        GroupStatements2.My.MyProject.Forms.DataSource.ODBCPassword = "secret"
         Closedown()
+        Assert.DoesNotContain("secret", File.ReadAllText(ini))
         HeadingFont = 0 : StatementFormat = 0 : APIUserID = ""
         AMod1_Startup()
+        Assert.Equal("secret", GroupStatements2.My.MyProject.Forms.DataSource.ODBCPassword)
         Assert.Equal(0S, NoIniFile)
         Assert.Equal(14, HeadingFont)
         Assert.Equal(3, StatementFormat)

@@ -94,6 +94,47 @@ Public Class StatementTests
             Statements("STATEMENT")
         End Using
         Assert.Equal("01/01/2026 to 31/12/2026", ReportDate)
+        ' A year ending in February 2028 ends on the 29th, though the months chosen end in 2027.
+        FirstMonth = 3
+        Using New Dialogs(Dialogs.Click("OK"), Sub(f)
+                                                   Dim d As DateRangeMth = CType(f, DateRangeMth)
+                                                   d.CmbFinYear.SelectedIndex = 0 : d.FromMth.SelectedIndex = 0 : d.ToMth.SelectedIndex = 9
+                                                   d.CmdOkay.PerformClick()
+                                                   If d.Visible Then d.Cancel.PerformClick()
+                                               End Sub)
+            Statements("STATEMENT")
+        End Using
+        Assert.Equal("01/03/2027 to 31/12/2027", ReportDate)
+        Assert.Equal("29/02/2028", GroupStatements2.My.MyProject.Forms.DateRangeMth.EndFinancialYear)
+    End Sub
+
+    <Fact>
+    Public Sub AGroupListWithoutValuesOffersNoGroupAndEndsTheRun()
+        Prefer()
+        GetCustomLists()
+        For i As Integer = 1 To TotListSub
+            If CustomListNbr(i) = GroupBoxNbr Then CustomListType(i) = ""
+        Next
+        Dim d As New Dialogs(Dialogs.Click("OK"), Dates("01/07/2026", "30/11/2026"))
+        Using d
+            Statements("STATEMENT")
+        End Using
+        Assert.Contains(d.Seen, Function(s) s.StartsWith("Group:"))
+    End Sub
+
+    <Fact>
+    Public Sub Format4DescribesEachInvoiceByItsMemo()
+        Prefer()
+        StatementFormat = 4 : InvoiceStatus = 2
+        Dim onlyFirst As Action(Of Form) = Sub(f)
+                                              Dim t As FilterTickBoxes = CType(f, FilterTickBoxes)
+                                              t.CmdNone.PerformClick()
+                                              t.LstGroup.SetItemChecked(0, True)
+                                              t.Exit_Renamed.PerformClick()
+                                          End Sub
+        Dim sheet = Statement("01/09/2026", "31/01/2027", New List(Of String), onlyFirst, Dialogs.Click("Yes"))
+        Dim r As Integer = RowOf(sheet, "02/09/2026")
+        Assert.Equal("Sale; Harbour Grocers Hamilton East", sheet.Cell(r, 4).GetString())
     End Sub
 
     <Fact>
@@ -127,6 +168,16 @@ Public Class StatementTests
         Assert.Equal({"Pre-Nov", "Nov", "Dec", "Jan"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(r, c).GetString().Trim()))
         Assert.Equal({4132.55, 1147.29, 1519.1, 0, 6798.94}, Enumerable.Range(1, 5).Select(Function(c) sheet.Cell(r + 1, c).GetDouble()))
         Assert.Equal("Paid with thanks", sheet.Cell(r + 2, 3).GetString())
+    End Sub
+
+    <Fact>
+    Public Sub SortKeysAreOrderedAcrossTheWholeShortRange()
+        Dim keys(30000) As String
+        For i As Integer = 1 To 30000
+            keys(i) = (30001 - i).ToString("00000")
+        Next
+        QSort(keys, 1S, 30000S, "")
+        Assert.Equal({"00001", "00002", "30000"}, {keys(1), keys(2), keys(30000)})
     End Sub
 
     <Fact>
