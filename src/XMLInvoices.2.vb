@@ -93,6 +93,7 @@ Partial Module XMLInvoices
         LongestItemCode = 0
         LongestItemName = 0
         OpeningBal = 0
+        OutputFileType = ""
         PageNbr = 0
         PrtCancelled = 0
         PrnCopies = 0

@@ -103,6 +103,25 @@ Public Class InvoiceTests
     End Sub
 
     <Fact>
+    Public Sub CancellingARunKeepsTheReportOfTheRunBefore()
+        Prefer()
+        Directory.CreateDirectory(Folder)
+        File.Delete(Folder & "invoices.XLSX")
+        OutputFilePath = Folder : OutputFileName = "invoices"
+        Dim reportOnly As Action(Of Form) = Sub(f)
+                                                Dim o As FilterInvoiceOutput = CType(f, FilterInvoiceOutput)
+                                                o.ChkReport.Checked = True : o.ChkXML.Checked = False
+                                                o.CmdExit.PerformClick()
+                                            End Sub
+        Run(Dialogs.Click("OK"), reportOnly, Dialogs.Click("OK"), Dialogs.Click("OK"), Dialogs.Click("Save"))
+        Assert.True(File.Exists(Folder & "invoices.XLSX"))
+        Using New Dialogs(Dialogs.Click("Cancel"))
+            Invoices(RptNo)
+        End Using
+        Assert.True(File.Exists(Folder & "invoices.XLSX"))
+    End Sub
+
+    <Fact>
     Public Sub AnXmlFileNameIsNeverOneAlreadyInTheFolder()
         Directory.CreateDirectory(Folder)
         XMLOutputPathName = Folder : XMLRunMode = "Test"
