@@ -23,6 +23,23 @@ Public Class StatementTests
                End Sub
     End Function
 
+    Private Shared Function Months(year As Integer, fromMonth As Integer, toMonth As Integer) As Action(Of Form)
+        Return Sub(f)
+                   Dim d As DateRangeMth = CType(f, DateRangeMth)
+                   d.CmbFinYear.SelectedIndex = year : d.FromMth.SelectedIndex = fromMonth : d.ToMth.SelectedIndex = toMonth
+                   d.CmdOkay.PerformClick()
+                   If d.Visible Then d.Cancel.PerformClick()
+               End Sub
+    End Function
+
+    ' The customer list with only its first store ticked.
+    Private Shared ReadOnly OnlyFirst As Action(Of Form) = Sub(f)
+                                                             Dim t As FilterTickBoxes = CType(f, FilterTickBoxes)
+                                                             t.CmdNone.PerformClick()
+                                                             t.LstGroup.SetItemChecked(0, True)
+                                                             t.Exit_Renamed.PerformClick()
+                                                         End Sub
+
     ' A statement for the first group, Harbour Grocers, in Excel; pick answers the customer list.
     Private Shared Function Statement(fromDate As String, toDate As String, seen As List(Of String), ParamArray pick() As Action(Of Form)) As IXLWorksheet
         Directory.CreateDirectory(Folder)
@@ -85,23 +102,13 @@ Public Class StatementTests
         Assert.Equal("2027-01-31", sODBCToDate)
         ' By months, any range is allowed: January to December of the year to March 2027.
         StatementDateOnly = 0 : DatefromKeys = 0
-        Using New Dialogs(Dialogs.Click("OK"), Sub(f)
-                                                   Dim d As DateRangeMth = CType(f, DateRangeMth)
-                                                   d.CmbFinYear.SelectedIndex = 1 : d.FromMth.SelectedIndex = 9 : d.ToMth.SelectedIndex = 8
-                                                   d.CmdOkay.PerformClick()
-                                                   If d.Visible Then d.Cancel.PerformClick()
-                                               End Sub)
+        Using New Dialogs(Dialogs.Click("OK"), Months(1, 9, 8))
             Statements("STATEMENT")
         End Using
         Assert.Equal("01/01/2026 to 31/12/2026", ReportDate)
         ' A year ending in February 2028 ends on the 29th, though the months chosen end in 2027.
         FirstMonth = 3
-        Using New Dialogs(Dialogs.Click("OK"), Sub(f)
-                                                   Dim d As DateRangeMth = CType(f, DateRangeMth)
-                                                   d.CmbFinYear.SelectedIndex = 0 : d.FromMth.SelectedIndex = 0 : d.ToMth.SelectedIndex = 9
-                                                   d.CmdOkay.PerformClick()
-                                                   If d.Visible Then d.Cancel.PerformClick()
-                                               End Sub)
+        Using New Dialogs(Dialogs.Click("OK"), Months(0, 0, 9))
             Statements("STATEMENT")
         End Using
         Assert.Equal("01/03/2027 to 31/12/2027", ReportDate)
@@ -126,13 +133,7 @@ Public Class StatementTests
     Public Sub Format4DescribesEachInvoiceByItsMemo()
         Prefer()
         StatementFormat = 4 : InvoiceStatus = 2
-        Dim onlyFirst As Action(Of Form) = Sub(f)
-                                              Dim t As FilterTickBoxes = CType(f, FilterTickBoxes)
-                                              t.CmdNone.PerformClick()
-                                              t.LstGroup.SetItemChecked(0, True)
-                                              t.Exit_Renamed.PerformClick()
-                                          End Sub
-        Dim sheet = Statement("01/09/2026", "31/01/2027", New List(Of String), onlyFirst, Dialogs.Click("Yes"))
+        Dim sheet = Statement("01/09/2026", "31/01/2027", New List(Of String), OnlyFirst, Dialogs.Click("Yes"))
         Dim r As Integer = RowOf(sheet, "02/09/2026")
         Assert.Equal("Sale; Harbour Grocers Hamilton East", sheet.Cell(r, 4).GetString())
     End Sub
@@ -143,12 +144,6 @@ Public Class StatementTests
         InvoiceStatus = 2
         ' As after an earlier run that stopped at the Demo limit.
         PrtCancelled = True
-        Dim onlyFirst As Action(Of Form) = Sub(f)
-                                              Dim t As FilterTickBoxes = CType(f, FilterTickBoxes)
-                                              t.CmdNone.PerformClick()
-                                              t.LstGroup.SetItemChecked(0, True)
-                                              t.Exit_Renamed.PerformClick()
-                                          End Sub
         ' The bottom text is typed in Preferences > Text; a Cancel there keeps it.
         PrintText = -1
         Dim bottomText As Action(Of Form) = Sub(f)
@@ -163,7 +158,7 @@ Public Class StatementTests
             GroupStatements2.My.MyProject.Forms.TextEntry.ShowDialog()
         End Using
         ' One store, so no Demo limit; the statement ends in January.
-        Dim sheet = Statement("01/09/2026", "31/01/2027", New List(Of String), onlyFirst, Dialogs.Click("Yes"))
+        Dim sheet = Statement("01/09/2026", "31/01/2027", New List(Of String), OnlyFirst, Dialogs.Click("Yes"))
         Dim r As Integer = RowOf(sheet, "BALANCE")
         Assert.Equal({"Pre-Nov", "Nov", "Dec", "Jan"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(r, c).GetString().Trim()))
         Assert.Equal({4132.55, 1147.29, 1519.1, 0, 6798.94}, Enumerable.Range(1, 5).Select(Function(c) sheet.Cell(r + 1, c).GetDouble()))
