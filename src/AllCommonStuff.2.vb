@@ -235,8 +235,8 @@ ErrorHandler:
         MthDays(9) = 30 : MthDays(10) = 31 : MthDays(11) = 30 : MthDays(12) = 31
         YY = Date.Now.Year 'YY is current year
 
-        ' February's length follows the current calendar year, not the year of the month being
-        ' reported. When the tool runs in a leap year, every February lookup gives 29.
+        ' February's length here follows the current calendar year. The date routines take a month's
+        ' length from the year of the date they read.
         If Date.IsLeapYear(YY) = True Then 'Test year of which month being read
             MthDays(2) = 29
         End If

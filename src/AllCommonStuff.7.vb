@@ -185,20 +185,19 @@ L0:
 
     ''' <summary>
     ''' sEndFY is dd/mm/yyyy or mm/dd/yyyy, depending on WinDateFormat. The result is yyyymm
-    ''' followed by the month length from MthDays, so an end month of 06 in 2024 gives 202406 plus
-    ''' MthDays(6).
+    ''' followed by the month's length in that year, so an end month of 02 in 2024 gives 20240229.
     ''' </summary>
     Public Sub ResetENDDates(ByRef sEndFY As String, ByRef sEndYMD As String)
         Dim iTemp As Short, sTemp As String
 
         If WinDateFormat = "DMY" Then 'Are current company dates in ddmmyyyy format?
             iMth = Val(Mid(sEndFY, 4, 2))
-            iTemp = MthDays(iMth)
+            iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
             sTemp = CStr(iTemp)
             sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 4, 2) & sTemp
         Else 'If mmddyyyy format then convert
             iMth = Val(Mid(sEndFY, 1, 2))
-            iTemp = MthDays(iMth)
+            iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
             sTemp = CStr(iTemp)
             sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 1, 2) & sTemp
         End If
@@ -287,8 +286,8 @@ X0:
     End Sub
 
     ''' <summary>
-    ''' With FirstMonth 7 and CurrentYear 2024, the start is 20230701 and the end is 2024 plus 06
-    ''' plus MthDays(6). With FirstMonth 1, both dates fall in CurrentYear.
+    ''' With FirstMonth 7 and CurrentYear 2024, the start is 20230701 and the end is 20240630.
+    ''' With FirstMonth 1, both dates fall in CurrentYear.
     ''' </summary>
     Public Sub SetDatesForCurrentFile(ByRef sStartMYOBYearYMD As String, ByRef sEndMYOBYearYMD As String)
         Dim iYear As Short
@@ -310,7 +309,7 @@ X0:
         If M = 0 Then M = 12
         sMM = CStr(M)
         If Len(sMM) = 1 Then sMM = "0" & sMM
-        DDV = MthDays(M)
+        DDV = Date.DaysInMonth(CurrentYear, M)
         sDD = CStr(DDV)
         sEndMYOBYearYMD = CStr(CurrentYear) + sMM + sDD
     End Sub
@@ -365,7 +364,7 @@ X0:
             sToYMD = Mid(sToDate, 7) & Mid(sToDate, 4, 2) & Left(sToDate, 2)
             sStartYMD = Mid(sStartFY, 7) & Mid(sStartFY, 4, 2) & "01"
             iMth = Val(Mid(sEndFY, 4, 2))
-            iTemp = MthDays(iMth)
+            iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
             sTemp = CStr(iTemp)
             sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 4, 2) & sTemp
         Else 'If mmddyyyy format then convert
@@ -373,7 +372,7 @@ X0:
             sToYMD = Mid(sToDate, 7) & Mid(sToDate, 1, 2) & Mid(sToDate, 4, 2)
             sStartYMD = Mid(sStartFY, 7) & Mid(sStartFY, 1, 2) & "01"
             iMth = Val(Mid(sEndFY, 1, 2))
-            iTemp = MthDays(iMth)
+            iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
             sTemp = CStr(iTemp)
             sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 1, 2) & sTemp
         End If
@@ -467,7 +466,7 @@ SPECIALS:
     ''' <summary>
     ''' Builds exclusive bounds one day outside the range. For example, 2024-07-01 gives 2024-06-30,
     ''' and 2024-01-01 gives 2023-12-31. A to date of 2024-12-31 gives 2025-01-01. Month ends,
-    ''' including February, come from MthDays.
+    ''' including February, are those of the date's own year.
     ''' </summary>
     Public Sub FindAPI_Dates(ByRef sODBCFromDate As String, ByRef sODBCToDate As String, ByRef sAPIFromDateLessOne As String, ByRef sAPIToDatePlusOne As String)
 
@@ -482,7 +481,7 @@ SPECIALS:
         If DD = 0 Then
             MM = MM - 1
             If MM = 0 Then YY = YY - 1 : MM = 12
-            DD = MthDays(MM)
+            DD = Date.DaysInMonth(YY, MM)
         End If
         sDD = CStr(DD)
         If Len(sDD) = 1 Then sDD = "0" & sDD
@@ -493,7 +492,7 @@ SPECIALS:
         YY = Val(Left(sODBCToDate, 4))
         MM = Val(Mid(sODBCToDate, 6, 2))
         DD = Val(Mid(sODBCToDate, 9, 2))
-        If DD = MthDays(MM) Then
+        If DD = Date.DaysInMonth(YY, MM) Then
             MM = MM + 1
             If MM > 12 Then
                 YY = YY + 1
@@ -504,7 +503,7 @@ SPECIALS:
             sDD = "01"
         Else
             DD = DD + 1
-            If DD > MthDays(MM) Then
+            If DD > Date.DaysInMonth(YY, MM) Then
                 MM = MM + 1
                 If MM > 12 Then
                     YY = YY + 1

@@ -67,14 +67,6 @@ Public Class DateRange
         If OnlyToNeeded = 0 Then FromDateX = sFrom
         ToDateX = sTo
 
-        ' Every year divisible by 4 counts as leap, as in DateRangeMth. MthDays(2) is set for the
-        ' To date's year, since FindAPI_Dates steps past the To date by MthDays.
-        If Val(Strings.Left(YMD(sTo), 4)) Mod 4 = 0 Then
-            AllCommonStuff.MthDays(2) = 29
-        Else
-            AllCommonStuff.MthDays(2) = 28
-        End If
-
         ' The financial year that holds the To date, in DateRangeMth's form: 01/FirstMonth of the
         ' start year to the last day of the month before FirstMonth in the end year. With
         ' FirstMonth 7, 15/08/2024 gives 01/07/2024 to 30/06/2025.
