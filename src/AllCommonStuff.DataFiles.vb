@@ -284,7 +284,7 @@ Partial Module AllCommonStuff
     ''' </summary>
     Public Sub AddFileDateTime(ByRef sOldFile As String, ByRef sNewFile As String, ByRef sDataName As String)
         Dim sD As String, sM As String, sT As String
-        Dim cX As String, LenDateTime As String, LenMth As String
+        Dim cX As String, SpacePos As String, ColonPos As String
 
         Dim iX As String
 
@@ -305,14 +305,14 @@ Partial Module AllCommonStuff
         ' one. Example "25/03/2024 9:05:00": the space is at 11 and the colon at 13, so sT = "9" &
         ' "05" = "905". With "10:05:00" it is "1005". Without a ":", the two characters after the
         ' space are used.
-        LenDateTime = InStr(cX, " ")
-        LenMth = InStr(cX, ":")
-        If (LenMth - LenDateTime) = 3 Then iX = 2 Else iX = 1
+        SpacePos = InStr(cX, " ")
+        ColonPos = InStr(cX, ":")
+        If (ColonPos - SpacePos) = 3 Then iX = 2 Else iX = 1
 
-        If LenMth = 0 Or iX = 0 Then
-            sT = Mid(cX, LenDateTime + 1, 2)
+        If ColonPos = 0 Or iX = 0 Then
+            sT = Mid(cX, SpacePos + 1, 2)
         Else 'get hh
-            sT = Mid(cX, LenMth - iX, iX) & Mid(cX, LenMth + 1, 2)
+            sT = Mid(cX, ColonPos - iX, iX) & Mid(cX, ColonPos + 1, 2)
         End If
 
         'now get actual file date time

@@ -12,19 +12,19 @@ Partial Module AllCommonStuff
     ''' down two rows, and any other value sets up the page.
     ''' </summary>
     Public Sub ReportHeading(ByRef ShowPrtDialog As Short, ByRef NeedHdg As Short, ByRef NewPage As Short, ByRef HdgText As String, ByRef HdgTabs As Short, ByRef XLWS As Object, ByRef MergeCols As String, ByRef NoDateStamp As Short, ByRef TotLines As Short, ByRef XLRow As Integer, ByRef PrnCopies As Short, ByRef PrtCancelled As Short)
-        Dim d, e, o As Short
-        Dim s As String = ""
-        Dim w As String = ""
+        Dim CompanyFontSize, HeadingFontSize, BodyFontSize As Short
+        Dim ContactLine As String = ""
+        Dim HdgCompanyName As String = ""
 
         ' SCHEDULE reports use larger fonts and get no date line.
         If RptNo = "SCHEDULE" Then
-            d = 16
-            e = 14
-            o = 11
+            CompanyFontSize = 16
+            HeadingFontSize = 14
+            BodyFontSize = 11
         Else
-            d = 14
-            e = 12
-            o = 10
+            CompanyFontSize = 14
+            HeadingFontSize = 12
+            BodyFontSize = 10
         End If
 
         If PrtCancelled = 0 Then
@@ -48,15 +48,15 @@ Partial Module AllCommonStuff
                     ' row.
                     If NeedHdg And PageNbr < 2 Then
                         If RptNo = "CONBS" Or RptNo = "CONPL" Then
-                            w = ConsReportName
+                            HdgCompanyName = ConsReportName
                         Else
-                            w = ReportCompany
+                            HdgCompanyName = ReportCompany
                         End If
                         MergeCells(XLWS, MergeCols, sMergeLeftCol, sMergeRightCol)
                         XLWS.Cells(XLRow, sMergeLeftCol).Font.Bold = True
-                        XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = d
+                        XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = CompanyFontSize
                         XLWS.Cells(XLRow, sMergeLeftCol).Font.Color = ColorTranslator.ToOle(Color.DarkBlue)
-                        XLWS.Cells(XLRow, sMergeLeftCol).Value = w
+                        XLWS.Cells(XLRow, sMergeLeftCol).Value = HdgCompanyName
                         XLRow = XLRow + 1
                         TotLines = TotLines + 1
                         If Not My.Forms.Preferences.NoCompanyAddress And NoAddressOrPhone = 0 Then
@@ -75,12 +75,12 @@ Partial Module AllCommonStuff
                         If NoAddressOrPhone = 0 Then
                             sX = My.Forms.CompanyInfo.ContactDetails
                             If sX <> "" Then
-                                ' s starts empty, so with only "F" the line begins with spaces,
+                                ' ContactLine starts empty, so with only "F" the line begins with spaces,
                                 ' and with neither letter an empty row is still written and
                                 ' counted.
-                                If InStr(sX, "P") <> 0 Then s = "Phone: " & DBasePhone
-                                If InStr(sX, "F") <> 0 Then s = s & "    Fax: " & DBaseFax
-                                sX = s
+                                If InStr(sX, "P") <> 0 Then ContactLine = "Phone: " & DBasePhone
+                                If InStr(sX, "F") <> 0 Then ContactLine = ContactLine & "    Fax: " & DBaseFax
+                                sX = ContactLine
                                 MergeCells(XLWS, MergeCols, sMergeLeftCol, sMergeRightCol)
                                 XLWS.Cells(XLRow, sMergeLeftCol).Value = sX
                                 XLRow = XLRow + 1
@@ -94,7 +94,7 @@ Partial Module AllCommonStuff
                         If HdgText <> "" Then
                             MergeCells(XLWS, MergeCols, sMergeLeftCol, sMergeRightCol)
                             XLWS.Cells(XLRow, sMergeLeftCol).Font.Bold = True
-                            XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = e
+                            XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = HeadingFontSize
                             XLWS.Cells(XLRow, sMergeLeftCol).Font.Color = ColorTranslator.ToOle(Color.DarkRed)
                             XLWS.Cells(XLRow, sMergeLeftCol).Value = HdgText
                             XLRow = XLRow + 1
@@ -102,7 +102,7 @@ Partial Module AllCommonStuff
                             If HdgText2 <> "" Then
                                 MergeCells(XLWS, MergeCols, sMergeLeftCol, sMergeRightCol)
                                 XLWS.Cells(XLRow, sMergeLeftCol).Font.Bold = True
-                                XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = e
+                                XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = HeadingFontSize
                                 XLWS.Cells(XLRow, sMergeLeftCol).Font.Color = ColorTranslator.ToOle(Color.DarkBlue)
                                 XLWS.Cells(XLRow, sMergeLeftCol).Value = HdgText2
                                 XLRow = XLRow + 1
@@ -118,7 +118,7 @@ Partial Module AllCommonStuff
                                 sX = ReportDate
                             End If
                             MergeCells(XLWS, MergeCols, sMergeLeftCol, sMergeRightCol)
-                            XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = e
+                            XLWS.Cells(XLRow, sMergeLeftCol).Font.Size = HeadingFontSize
                             XLWS.Cells(XLRow, sMergeLeftCol).Value = sX
                             XLRow = XLRow + 2
                             TotLines = TotLines + 2
@@ -135,8 +135,8 @@ Partial Module AllCommonStuff
         ' written, so the caller's flag never carries over to the next page.
         NeedHdg = 0
         If PrintToFile Then
-            ' From XLRow, the 201 rows in columns A to Z get body font size o.
-            XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow + 200, "Z")).Font.Size = o
+            ' From XLRow, the 201 rows in columns A to Z get the body font size.
+            XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow + 200, "Z")).Font.Size = BodyFontSize
         End If
     End Sub
 

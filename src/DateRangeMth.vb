@@ -21,13 +21,13 @@ Friend Class DateRangeMth
 	Public StartFinancialYear As String
 	Public EndFinancialYear As String
 	Private Sub CmdOkay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdOkay.Click
-		Dim FromYear, FromMonth As Short
-		Dim ToYear, ToMonth, TwelveMonthYear As Short
+		Dim EndYear, FromMonth As Short
+		Dim StartYear, ToMonth, TwelveMonthYear As Short
 		Dim X As String = ""
 		Dim CheckDate As String = ""
 		Dim DayPart As String = ""
 		Dim MonthPart As String = ""
-		Dim WorkMonth As String = ""
+		Dim YearPart As String = ""
 
         ' Starts True and each check can only clear it; the dialog closes only if it is still
         ' True, otherwise it stays open with no message.
@@ -36,16 +36,16 @@ Friend Class DateRangeMth
 		' Index 0 is the year ending in CurrentYear + 1 and index 1 the year ending in
 		' CurrentYear, matching the items added in Load.
 		If CmbFinYear.SelectedIndex = 0 Then
-            FromYear = AllCommonStuff.CurrentYear + 1
+            EndYear = AllCommonStuff.CurrentYear + 1
         ElseIf CmbFinYear.SelectedIndex = 1 Then 
-            FromYear = AllCommonStuff.CurrentYear
+            EndYear = AllCommonStuff.CurrentYear
         End If
 
-        AllCommonStuff.SelectedYear = FromYear
+        AllCommonStuff.SelectedYear = EndYear
 
         If OnlyToNeeded <> 0 Then
             FromMonth = AllCommonStuff.FirstMonth
-            ToYear = 2000
+            StartYear = 2000
         End If
 
 		'Determine the starting period...
@@ -57,12 +57,11 @@ Friend Class DateRangeMth
             FromMonth = AllCommonStuff.iMth
 
 			' Months 1 to LastMth fall in the calendar year the financial year ends; later months
-			' fall in the year before. With FirstMonth 7 and FromYear 2025, September gives 2024.
-			' ToYear here is the year of the start date.
+			' fall in the year before. With FirstMonth 7 and EndYear 2025, September gives 2024.
 			If (AllCommonStuff.iMth >= 1) And (AllCommonStuff.iMth <= LastMth) Then
-				ToYear = FromYear
+				StartYear = EndYear
 			Else
-				ToYear = FromYear - 1
+				StartYear = EndYear - 1
 			End If
 		End If
 
@@ -75,22 +74,22 @@ Friend Class DateRangeMth
                 AllCommonStuff.iMth = ToMth.SelectedIndex + FromMonth
                 If AllCommonStuff.iMth > 12 Then AllCommonStuff.iMth = AllCommonStuff.iMth - 12
                 ToMonth = AllCommonStuff.iMth
-                TwelveMonthYear = FromYear
+                TwelveMonthYear = EndYear
 
                 If (ToMonth >= 1) And (ToMonth <= LastMth) Then
-                    TwelveMonthYear = FromYear
+                    TwelveMonthYear = EndYear
                     ' A From month in the same part of the year as the To month and later than it
                     ' means the twelve months began the calendar year before.
                     If FromMonth <= LastMth And FromMonth > ToMonth Then
-                        ToYear = ToYear - 1
+                        StartYear = StartYear - 1
                     End If
                 Else
                     ' Reached only when ToMonth is after LastMth, so the period ends in the year
-                    ' before FromYear.
+                    ' before EndYear.
                     If ToMonth >= LastMth Then
-                        TwelveMonthYear = FromYear - 1
-                        If FromMonth > ToMonth Or ToYear > TwelveMonthYear Then
-                            ToYear = ToYear - 1
+                        TwelveMonthYear = EndYear - 1
+                        If FromMonth > ToMonth Or StartYear > TwelveMonthYear Then
+                            StartYear = StartYear - 1
                         End If
                     End If
                 End If
@@ -103,16 +102,16 @@ Friend Class DateRangeMth
                 ToMonth = AllCommonStuff.iMth
 
                 'Find the end of the possible variable period ...
-                TwelveMonthYear = FromYear
+                TwelveMonthYear = EndYear
 
                 If (ToMonth >= 1) And (ToMonth <= LastMth) Then
                     'OK the current end of year
-                    TwelveMonthYear = FromYear
+                    TwelveMonthYear = EndYear
                 Else
                     If ToMonth >= FromMonth Then
                         'OK  previous end of year
-                        TwelveMonthYear = FromYear - 1
-                        If FirstMthIndex > LastMthIndex Then ToYear = ToYear - 1
+                        TwelveMonthYear = EndYear - 1
+                        If FirstMthIndex > LastMthIndex Then StartYear = StartYear - 1
                     End If
                 End If
 
@@ -157,9 +156,9 @@ Friend Class DateRangeMth
             End If
 
             If AllCommonStuff.WinDateFormat = "DMY" Then
-                X = "01/" & CStr(FromMonth) & "/" & CStr(ToYear)
+                X = "01/" & CStr(FromMonth) & "/" & CStr(StartYear)
             Else
-                X = CStr(FromMonth) & "/01/" & CStr(ToYear)
+                X = CStr(FromMonth) & "/01/" & CStr(StartYear)
             End If
             AllCommonStuff.CheckTheDate(X, CheckDate)
 
@@ -189,60 +188,60 @@ Friend Class DateRangeMth
             If AllCommonStuff.M > 12 Then AllCommonStuff.M = AllCommonStuff.M - 12
             If AllCommonStuff.M > ToMonth Then AllCommonStuff.N = AllCommonStuff.N - 1
 
-            WorkMonth = CStr(AllCommonStuff.N)
+            YearPart = CStr(AllCommonStuff.N)
             MonthPart = CStr(AllCommonStuff.M)
             ' Financial year dates pad the month to two digits; the period dates above do not.
             If Len(MonthPart) = 1 Then MonthPart = "0" & MonthPart
             DayPart = "01"
             If AllCommonStuff.WinDateFormat = "DMY" Then
-                StartFinancialYear = DayPart & "/" & MonthPart & "/" & WorkMonth
+                StartFinancialYear = DayPart & "/" & MonthPart & "/" & YearPart
             Else
-                StartFinancialYear = MonthPart & "/" & DayPart & "/" & WorkMonth
+                StartFinancialYear = MonthPart & "/" & DayPart & "/" & YearPart
             End If
 
             'End date .....
-            WorkMonth = CStr(TwelveMonthYear)
+            YearPart = CStr(TwelveMonthYear)
             AllCommonStuff.N = ToMonth
             MonthPart = CStr(AllCommonStuff.N)
             If Len(MonthPart) = 1 Then MonthPart = "0" & MonthPart
             DayPart = CStr(AllCommonStuff.MthDays(AllCommonStuff.N))
             If AllCommonStuff.WinDateFormat = "DMY" Then
-                EndFinancialYear = DayPart & "/" & MonthPart & "/" & WorkMonth
+                EndFinancialYear = DayPart & "/" & MonthPart & "/" & YearPart
             Else
-                EndFinancialYear = MonthPart & "/" & DayPart & "/" & WorkMonth
+                EndFinancialYear = MonthPart & "/" & DayPart & "/" & YearPart
             End If
 
         Else
             'Start date .....
-            AllCommonStuff.N = FromYear
+            AllCommonStuff.N = EndYear
             ' With FirstMonth above 1 the year starts in the previous calendar year: FirstMonth 7
-            ' and FromYear 2025 give 01/07/2024 to 30/06/2025.
+            ' and EndYear 2025 give 01/07/2024 to 30/06/2025.
             If AllCommonStuff.FirstMonth > 1 Then
                 AllCommonStuff.N = AllCommonStuff.N - 1
             End If
 
-            WorkMonth = CStr(AllCommonStuff.N)
+            YearPart = CStr(AllCommonStuff.N)
             MonthPart = CStr(AllCommonStuff.FirstMonth)
             If Len(MonthPart) = 1 Then MonthPart = "0" & MonthPart
             DayPart = "01"
             If AllCommonStuff.WinDateFormat = "DMY" Then
-                StartFinancialYear = DayPart & "/" & MonthPart & "/" & WorkMonth
+                StartFinancialYear = DayPart & "/" & MonthPart & "/" & YearPart
             Else
-                StartFinancialYear = MonthPart & "/" & DayPart & "/" & WorkMonth
+                StartFinancialYear = MonthPart & "/" & DayPart & "/" & YearPart
             End If
 
             'End date .....
-            WorkMonth = CStr(FromYear)
+            YearPart = CStr(EndYear)
             ' FirstMonth + 11, wrapped, is LastMth.
             AllCommonStuff.N = AllCommonStuff.FirstMonth + 11
             If AllCommonStuff.N > 12 Then AllCommonStuff.N = AllCommonStuff.N - 12
             MonthPart = CStr(AllCommonStuff.N)
             If Len(MonthPart) = 1 Then MonthPart = "0" & MonthPart
-            DayPart = CStr(Date.DaysInMonth(FromYear, AllCommonStuff.N))
+            DayPart = CStr(Date.DaysInMonth(EndYear, AllCommonStuff.N))
             If AllCommonStuff.WinDateFormat = "DMY" Then
-                EndFinancialYear = DayPart & "/" & MonthPart & "/" & WorkMonth
+                EndFinancialYear = DayPart & "/" & MonthPart & "/" & YearPart
             Else
-                EndFinancialYear = MonthPart & "/" & DayPart & "/" & WorkMonth
+                EndFinancialYear = MonthPart & "/" & DayPart & "/" & YearPart
             End If
 
         End If
@@ -250,7 +249,7 @@ Friend Class DateRangeMth
         If AllCommonStuff.ExitOkay Then
             ' Runs after the financial year dates are built, so those fields are filled even when
             ' this rejects the choice.
-            If Not OnlyToNeeded And TwelveMonthYear <> ToYear Then
+            If Not OnlyToNeeded And TwelveMonthYear <> StartYear Then
                 If AnyDateRange = 0 And ToMonth > LastMth Then
                     AllCommonStuff.ExitOkay = False
                 End If

@@ -92,7 +92,7 @@ Friend Class FilterInvoiceOutput
 
     End Sub
 
-    Private Sub Filter3_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub FilterInvoiceOutput_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' With no earlier choice the order-detail format is shown.
         If ReportFormat = "" Then ReportFormat = "ORDER"
         CmdRpt.Items.Clear()

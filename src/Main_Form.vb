@@ -63,7 +63,7 @@ Public Class Main_Form
         If ShowFiles Or APIFileUID = "" Or NeedNewAPIToken Then
             If DebugMode = "ON" Then MsgBox("In Main - About to show DataSource")
             DataSource.ShowDialog()
-            GoTo loc_EndStart
+            GoTo EndStart
         End If
         If DebugMode = "ON" Then MsgBox("In Main - About to Read files")
         NbrARFiles = 0
@@ -158,7 +158,7 @@ Public Class Main_Form
             sX1 = APIFileUID
             DataSource.ShowDialog()
         End If
-loc_EndStart:
+EndStart:
         If DebugMode = "ON" Then MsgBox("In Main - Other stuff")
         sX = ReportCompany
         ' Labels treat a single & as a mnemonic marker, so "Smith & Co" must become "Smith && Co"

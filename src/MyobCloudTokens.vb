@@ -44,8 +44,8 @@ Public Class MYOBCloudTokens
             Try
                 Threading.Thread.Sleep(1000)
                 theseTokens.OAuthResponse = CloudOauth.RenewTokens(theseTokens.OAuthResponse)
-            Catch ex5 As Exception
-                MsgBox("Token refresh error: " + If(ex5.InnerException, ex5).Message, MsgBoxStyle.Critical, "Error")
+            Catch ex As Exception
+                MsgBox("Token refresh error: " + If(ex.InnerException, ex).Message, MsgBoxStyle.Critical, "Error")
             End Try
         End If
         ' StartingUp stays set here, so the next call still applies the forced sign-in.

@@ -6,7 +6,7 @@ Partial Module XMLInvoices
     ''' heading. Every element goes through shared fields, so N, sTitle, sTitle2 and sX are reset
     ''' before each WriteToXML call.
     ''' </summary>
-    Private Sub XMLWriteADDress(ByRef XSub As Integer)
+    Private Sub XMLWriteAddress(ByRef XSub As Integer)
         N = AddressIndent
         sTitle = "STREET_ADDRESS"
         sTitle2 = ""

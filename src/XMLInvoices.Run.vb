@@ -79,7 +79,7 @@ Partial Module XMLInvoices
         DiscountPC = 0
         EscapeKeyPressed = False
         ExcelOutputFileName = ""
-        GrandTotQtyDbl = 0
+        GrandTotQty = 0
         GrandTotExclVal = 0
         GrandTotInclVal = 0
         GroupTotalV = 0
@@ -1392,7 +1392,7 @@ NextInvoice:
                         CustGSTTot = CustGSTTot + InvoiceGSTTot
                         CustInclTot = CustInclTot + InvoiceInclTot
 
-                        GrandTotQtyDbl = GrandTotQtyDbl + InvoiceWeightTot
+                        GrandTotQty = GrandTotQty + InvoiceWeightTot
                         GrandTotExclVal = GrandTotExclVal + InvoiceExclTot
                         GrandTotInclVal = GrandTotInclVal + InvoiceInclTot
 
@@ -1653,7 +1653,7 @@ WrapUp:
                 CustGSTTot = CustGSTTot + InvoiceGSTTot
                 CustInclTot = CustInclTot + InvoiceInclTot
 
-                GrandTotQtyDbl = GrandTotQtyDbl + InvoiceWeightTot
+                GrandTotQty = GrandTotQty + InvoiceWeightTot
                 GrandTotExclVal = GrandTotExclVal + InvoiceExclTot
                 GrandTotInclVal = GrandTotInclVal + InvoiceInclTot
 
@@ -1678,7 +1678,7 @@ WrapUp:
 
                     ' The grand totals reuse the Cust fields for PrintTotals. Grand GST is derived
                     ' as Incl - Excl because no grand GST total is kept.
-                    CustQty = GrandTotQtyDbl
+                    CustQty = GrandTotQty
                     CustExclTot = GrandTotExclVal
                     CustGSTTot = GrandTotInclVal - GrandTotExclVal
                     CustInclTot = GrandTotInclVal

@@ -279,8 +279,8 @@ Partial Module XMLInvoices
 
     Private Sub EmailXMLFile()
 
-        Dim OutapP As Outlook.Application
-        Dim [nAmeSpace] As Outlook.NameSpace
+        Dim OutlookApp As Outlook.Application
+        Dim MapiNamespace As Outlook.NameSpace
         Dim MailItem As Object
 
         sX = "" 'Holds the outcome as send/not send
@@ -331,9 +331,9 @@ Partial Module XMLInvoices
         Loop
 
         If sX = "SEND" Then 'Send the file
-            OutapP = New Outlook.Application
-            [nAmeSpace] = OutapP.GetNamespace("MAPI")
-            MailItem = OutapP.CreateItem(Outlook.OlItemType.olMailItem)
+            OutlookApp = New Outlook.Application
+            MapiNamespace = OutlookApp.GetNamespace("MAPI")
+            MailItem = OutlookApp.CreateItem(Outlook.OlItemType.olMailItem)
 
             MailItem.To = XMLDetailsEmail
 
@@ -346,8 +346,8 @@ Partial Module XMLInvoices
 
             'Release the memory
             MailItem = Nothing
-            [nAmeSpace] = Nothing
-            OutapP = Nothing
+            MapiNamespace = Nothing
+            OutlookApp = Nothing
 
             ' Recorded only after Send has been called, so a run with no send never skips the
             ' prompt.

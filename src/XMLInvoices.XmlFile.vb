@@ -179,7 +179,7 @@ Partial Module XMLInvoices
 		N = 3 : sTitle = "COMPANY" : sTitle2 = "" : HeadingBegin = True : sX = "" : Call WriteToXML()
 		N = 4 : sTitle = "NAME" : sTitle2 = "" : sX = AryCustName(HeadOfficeSub) : Call WriteToXML()
 		N = 4 : sTitle = "ORG_ID" : sTitle2 = "OrgType=" & sDQ & "EAN_Prefix" & sDQ : sX = XMLCustomerEANPrefix : Call WriteToXML()
-		XSub = HeadOfficeSub : AddressIndent = 4 : Call XMLWriteADDress(XSub)
+		XSub = HeadOfficeSub : AddressIndent = 4 : Call XMLWriteAddress(XSub)
 		N = 3 : sTitle = "COMPANY" : sTitle2 = "" : HeadingEnd = True : sX = "" : Call WriteToXML()
 
 		N = 3 : sTitle = "SUPPLIER_STORE_CODE" : sTitle2 = "" : sX = "" : Call WriteToXML()
@@ -194,7 +194,7 @@ Partial Module XMLInvoices
 		N = 6 : sTitle = "COMPANY" : sTitle2 = "" : HeadingBegin = True : sX = "" : Call WriteToXML()
 		N = 7 : sTitle = "NAME" : sTitle2 = "" : sX = AryCustName(HeadOfficeSub) : Call WriteToXML()
 		N = 7 : sTitle = "ORG_ID" : sTitle2 = "OrgType=" & sDQ & "EAN_Prefix" & sDQ : sX = XMLCustomerEANPrefix : Call WriteToXML()
-		XSub = HeadOfficeSub : AddressIndent = 7 : Call XMLWriteADDress(XSub)
+		XSub = HeadOfficeSub : AddressIndent = 7 : Call XMLWriteAddress(XSub)
 		N = 6 : sTitle = "COMPANY" : sTitle2 = "" : HeadingEnd = True : sX = "" : Call WriteToXML()
 		N = 5 : sTitle = "BILL_TO" : sTitle2 = "" : HeadingEnd = True : sX = "" : Call WriteToXML()
 
@@ -223,7 +223,7 @@ Partial Module XMLInvoices
 		N = 3 : sTitle = "COMPANY" : sTitle2 = "" : HeadingBegin = True : sX = "" : Call WriteToXML()
 		N = 4 : sTitle = "NAME" : sTitle2 = "" : sX = AryCustName(MerchantSub) : Call WriteToXML()
 		N = 4 : sTitle = "ORG_ID" : sTitle2 = "OrgType=" & sDQ & "EAN_Prefix" & sDQ : sX = SupplierEANPrefix : Call WriteToXML()
-		XSub = MerchantSub : AddressIndent = 4 : Call XMLWriteADDress(XSub)
+		XSub = MerchantSub : AddressIndent = 4 : Call XMLWriteAddress(XSub)
 		N = 3 : sTitle = "COMPANY" : sTitle2 = "" : HeadingEnd = True : sX = "" : Call WriteToXML()
 		N = 3 : sTitle = "SUPPLIER_INTERNAL_CODE" : sTitle2 = "" : sX = "" : Call WriteToXML()
 		N = 3 : sTitle = "FOODSTUFFS_SUPPLIER_CODE" : sTitle2 = "" : sX = SupplierCode : Call WriteToXML()

@@ -23,11 +23,11 @@ Partial Module XMLInvoices
     Dim InvDate, InvNbr, SendingFiles As String
     Dim AmtV, GroupTotalV, GrandTotExclVal, GrandTotInclVal, InvWeightTot, InvLineExclTot, InvLineGSTTot, InvLineInclTot, InvoiceWeightTot, InvoiceExclTot, InvoiceGSTTot, InvoiceInclTot, InvTotAfterDiscV, InvTotBeforeDiscV, InvTotDiscV, CustQty, CustExclTot, CustGSTTot, CustInclTot, BasePrice, DeliveredQty As Decimal
     ''' <summary>
-    ''' GrandTotQtyDbl is Decimal, but QtyV, WeightV, DiscountPC and ConvertFactor are Double.
+    ''' GrandTotQty is Decimal, but QtyV, WeightV, DiscountPC and ConvertFactor are Double.
     ''' Arithmetic that mixes them with the Decimal fields yields Double, so those results lose
     ''' Decimal's exact rounding.
     ''' </summary>
-    Dim GrandTotQtyDbl As Decimal, QtyV, WeightV, DiscountPC As Double, PriceBeforeDiscV, PriceAfterDiscV As Decimal, ConvertFactor As Double
+    Dim GrandTotQty As Decimal, QtyV, WeightV, DiscountPC As Double, PriceBeforeDiscV, PriceAfterDiscV As Decimal, ConvertFactor As Double
     Dim LinePriceV As Decimal
     Dim BalPrinted, HeadingBegin, HeadingEnd, ItemDiscount, PrintingBFwd, ReportConfirmed, ReportNotWanted, ThisIsCredit, ProcessingCustomer As Boolean
     Dim OpeningBal, Total, TotBox1, TotBox2, TotBox3, TotBox4, TotCustVal As Decimal, TotalInvoices As Short, TotalLinesV As Decimal, LinesThisInvoice As Short
