@@ -13,7 +13,7 @@ Imports System.Web.Script
 Imports System.Web.Script.Serialization
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
-Imports JsonSerialization
+Imports Newtonsoft.Json.Serialization
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Excel.XlHAlign
 Imports Microsoft.Office.Interop.Excel.XlPrintErrors
