@@ -395,7 +395,7 @@ PathExistErr:
         Exit Function
 
 FileExistsErr:
-        GotError = Val(Err.Number)
+        GotError = Err.Number
         Resume Next
     End Function
 

@@ -481,8 +481,8 @@ Partial Module AllCommonStuff
         Dim i As Short
         For i = 1 To Len(sX)
             ' An empty or all-zero string gives "". "000123" gives "123".
-            If Mid(sX, CInt(i), 1) <> "0" Then
-                sY = Mid(sX, CInt(i))
+            If Mid(sX, i, 1) <> "0" Then
+                sY = Mid(sX, i)
                 Exit For
             End If
         Next i
@@ -492,11 +492,11 @@ Partial Module AllCommonStuff
         Dim i As Short
         Dim sUChr As String
         For i = 1 To Len(sX)
-            sUChr = UCase(Mid(sX, CInt(i), 1))
+            sUChr = UCase(Mid(sX, i, 1))
             ' Letters are tested in upper case but appended as typed, so case is kept. Letters
             ' outside A to Z are dropped.
             If Asc(sUChr) >= Asc("A") And Asc(sUChr) <= Asc("Z") Or sUChr = " " Then
-                sRslt = sRslt & Mid(sX, CInt(i), 1)
+                sRslt = sRslt & Mid(sX, i, 1)
             End If
         Next i
     End Sub

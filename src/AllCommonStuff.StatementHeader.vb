@@ -326,7 +326,7 @@ SkipStHdr:
         ExitOkay = True
         OutputFileType = "EXCEL"
         Dim ptrPassing As Boolean
-        ptrPassing = CBool(ExitOkay)
+        ptrPassing = ExitOkay
         ' A false flag or a type other than EXCEL coming back counts as cancel.
         GetOutputFileName(ptrPassing, OutputFileType)
         ExitOkay = ptrPassing

@@ -53,7 +53,7 @@ Partial Module AllCommonStuff
     ''' </summary>
     Public Function LeftofTab(ByRef FmtStr As String) As String
         LeftofTab = ""
-        N = InStr(FmtStr, Chr(9))
+        N = InStr(FmtStr, vbTab)
         If N > 0 Then
             FmtStr = Left(FmtStr, N - 1)
         Else
@@ -69,11 +69,11 @@ Partial Module AllCommonStuff
         Dim i As Short
 
         For i = 1 To Len(FmtStr)
-            If Mid(FmtStr, CInt(i), 1) = sOldChar Then
+            If Mid(FmtStr, i, 1) = sOldChar Then
                 If sNewChar = "" Then
-                    Mid(FmtStr, CInt(i), 1) = " "
+                    Mid(FmtStr, i, 1) = " "
                 Else
-                    Mid(FmtStr, CInt(i), 1) = sNewChar
+                    Mid(FmtStr, i, 1) = sNewChar
                 End If
             End If
         Next i
@@ -188,18 +188,16 @@ L0:
     ''' followed by the month's length in that year, so an end month of 02 in 2024 gives 20240229.
     ''' </summary>
     Public Sub ResetENDDates(ByRef sEndFY As String, ByRef sEndYMD As String)
-        Dim iTemp As Short, sTemp As String
+        Dim iTemp As Short
 
         If WinDateFormat = "DMY" Then 'Are current company dates in ddmmyyyy format?
             iMth = Val(Mid(sEndFY, 4, 2))
             iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
-            sTemp = CStr(iTemp)
-            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 4, 2) & sTemp
+            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 4, 2) & iTemp
         Else 'If mmddyyyy format then convert
             iMth = Val(Mid(sEndFY, 1, 2))
             iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
-            sTemp = CStr(iTemp)
-            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 1, 2) & sTemp
+            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 1, 2) & iTemp
         End If
     End Sub
 
@@ -237,10 +235,10 @@ L0:
 
         'If sX contains "." replace with "/", count number of "/"s
         For i = 1 To Len(sX)
-            If Mid(sX, CInt(i), 1) = "." Then Mid(sX, CInt(i), 1) = "/"
+            If Mid(sX, i, 1) = "." Then Mid(sX, i, 1) = "/"
             ' Dots are converted before counting, so a mix such as 5.7/2024 also counts as two
             ' slashes.
-            If Mid(sX, CInt(i), 1) = "/" Then iSlash = iSlash + 1
+            If Mid(sX, i, 1) = "/" Then iSlash = iSlash + 1
         Next i
         If iSlash <> 2 Then
             GoTo X0
@@ -319,7 +317,7 @@ X0:
                                ByRef sFromYMD As String, ByRef sToYMD As String, ByRef sStartFY As String, ByRef sEndFY As String,
                                ByRef sStartYMD As String, ByRef sEndYMD As String, ByRef ReportDate As String)
         Dim iTemp As Short
-        Dim iMscr, sTemp, sDaysMthsYrs As String
+        Dim sTemp, sDaysMthsYrs As String
 
         'SET DATES FOR ODBC
         '------------------
@@ -332,8 +330,7 @@ X0:
             ' DateString is always MM-dd-yyyy, so it is rearranged to day-month order before
             ' formatting.
             sTemp = Mid(DateString, 4, 2) & "-" & Left(DateString, 2) & "-" & Right(DateString, 4)
-            iMscr = sTemp
-            sDaysMthsYrs = Format(iMscr, "dd mmmm yyyy")
+            sDaysMthsYrs = Format(sTemp, "dd mmmm yyyy")
             If Left(sDaysMthsYrs, 1) = "0" Then sDaysMthsYrs = Mid(sDaysMthsYrs, 2)
         Else 'mm/dd/yyyy
             sX = sFromDate
@@ -341,8 +338,7 @@ X0:
             sX = sToDate
             sODBCToDate = Right(sX, 4) & "-" & Mid(sX, 1, 2) & "-" & Mid(sX, 4, 2)
             sTemp = Mid(DateString, 1, 2) & "-" & Mid(DateString, 4, 2) & "-" & Right(DateString, 4)
-            iMscr = sTemp
-            sDaysMthsYrs = Format(iMscr, "mmmm dd yyyy")
+            sDaysMthsYrs = Format(sTemp, "mmmm dd yyyy")
         End If
 
         'Get the number of months in period
@@ -365,16 +361,14 @@ X0:
             sStartYMD = Mid(sStartFY, 7) & Mid(sStartFY, 4, 2) & "01"
             iMth = Val(Mid(sEndFY, 4, 2))
             iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
-            sTemp = CStr(iTemp)
-            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 4, 2) & sTemp
+            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 4, 2) & iTemp
         Else 'If mmddyyyy format then convert
             sFromYMD = Mid(sFromDate, 7) & Mid(sFromDate, 1, 2) & Mid(sFromDate, 4, 2)
             sToYMD = Mid(sToDate, 7) & Mid(sToDate, 1, 2) & Mid(sToDate, 4, 2)
             sStartYMD = Mid(sStartFY, 7) & Mid(sStartFY, 1, 2) & "01"
             iMth = Val(Mid(sEndFY, 1, 2))
             iTemp = Date.DaysInMonth(Val(Mid(sEndFY, 7)), iMth)
-            sTemp = CStr(iTemp)
-            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 1, 2) & sTemp
+            sEndYMD = Mid(sEndFY, 7) & Mid(sEndFY, 1, 2) & iTemp
         End If
 
         'Verify start month in year comes before 'from month' and get number of start month

@@ -721,7 +721,7 @@ TheNext:
                 sXItemName = Replace(sXItemName, vbCr, "")          'vbCr delim (in column memo)
 
                 sCrtDescr = ActiveItem.Description
-                XSellingPrice = CDec(ActiveItem.BaseSellingPrice)
+                XSellingPrice = ActiveItem.BaseSellingPrice
 
                 XBuy = "" : If ActiveItem.IsBought = True Then XBuy = "Y"
                 XSell = "" : If ActiveItem.IsSold = True Then XSell = "Y"
@@ -732,9 +732,9 @@ TheNext:
                 ' Left empty when the item has no selling details or no per-unit quantity.
                 XSellUnit = "" : Try : XSellUnit = CStr(ActiveItem.SellingDetails.ItemsPerSellingUnit.Value) : Catch ex As Exception : End Try
 
-                XQty = CDbl(ActiveItem.QuantityOnHand)
+                XQty = ActiveItem.QuantityOnHand
                 XValOH = ActiveItem.CurrentValue
-                XSellingPrice = CDec(ActiveItem.BaseSellingPrice) 'back to unit selling price !! (was Total value of item for FY start)
+                XSellingPrice = ActiveItem.BaseSellingPrice 'back to unit selling price !! (was Total value of item for FY start)
 
                 Try
                     sInclusive = "" : If ActiveItem.SellingDetails.IsTaxInclusive = True Then sInclusive = "Y"
@@ -743,7 +743,7 @@ TheNext:
                 End Try
 
                 Try     'get the Tax Rate
-                    sTaxCode = CType(ActiveItem.SellingDetails.TaxCode, TaxCodeLink).ToString
+                    sTaxCode = ActiveItem.SellingDetails.TaxCode.ToString
                     GetTaxRate(sTaxCode, XTaxRate, TrnTaxCode)
                 Catch ex As Exception
                     sTaxCode = "" : XTaxRate = 0        'zero rated or tax free ??
@@ -1170,12 +1170,12 @@ TheNextAc2:
             ReadingDBase.Close()
             sX = "Error when reading Item Sales: " & vbCrLf
             sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex) & vbCrLf
-            ' With TimeOutError set the user may carry on. Answer 7 is No and stops the run. Any
+            ' With TimeOutError set the user may carry on. Answer No stops the run. Any
             ' other error always sets EscapeKeyPressed.
             If TimeOutError <> 0 Then
                 sX = sX & "  Do you wish to continue? "
                 iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
-                If iMsgR = 7 Then EscapeKeyPressed = True
+                If iMsgR = vbNo Then EscapeKeyPressed = True
             Else
                 MessageBox.Show(sX, "An Error has occured ")
                 EscapeKeyPressed = True
@@ -1241,7 +1241,7 @@ TheNextAc2:
                 If activeItemInvoice.Lines(LineNbr).Total = 0 Then GoTo NextLine
                 If Left(activeItemInvoice.Lines(LineNbr).Type.ToString, 1) <> "T" Then GoTo NextLine
                 Try         'TransItem
-                    sCrtItemUID = CType(activeItemInvoice.Lines(LineNbr).Item, BaseLink).UID.ToString
+                    sCrtItemUID = activeItemInvoice.Lines(LineNbr).Item.UID.ToString
                     ItemSub = BinarySearch(ItemUID, sCrtItemUID, TotItemSub)
                     ' Lines for items not in the loaded item table are skipped.
                     If ItemSub < 1 Then GoTo NextLine

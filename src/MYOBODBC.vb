@@ -461,13 +461,13 @@ Module MYOBODBC
       Dim sRet As String
       Dim lCount As Integer
       Dim sBuff As String
-      Dim sSize As String
+      Dim lSize As Integer
 
       sRet = ""
-      sSize = CStr(256)
-      sBuff = New String(Chr(0), CType(sSize, Short))
+      lSize = 256
+      sBuff = New String(ControlChars.NullChar, lSize)
 
-      lCount = GetLocaleInfo(LOCALE_SYSTEM_DEFAULT, lLocaleNum, sBuff, CType(sSize, Integer))
+      lCount = GetLocaleInfo(LOCALE_SYSTEM_DEFAULT, lLocaleNum, sBuff, lSize)
       If lCount > 0 Then
          sRet = UCase(Left(sBuff, lCount - 1))
       End If

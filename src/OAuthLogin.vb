@@ -45,8 +45,7 @@ Module OAuthLogin
 
     Private Function ExtractSubstring(input As String, startsWith As String, endsWith As String) As String
         Dim match As Match = Regex.Match(input, startsWith & "(.*)" & endsWith)
-        Dim extractedSubstring As String = match.Groups(1).Value
-        Return extractedSubstring
+        Return match.Groups(1).Value
     End Function
 
 End Module

@@ -43,8 +43,7 @@ Public Class SelreliaExceptionInterpreter
 
             End If
         ElseIf TypeOf ex Is MYOB.AccountRight.SDK.ApiOperationException Then
-            Dim apiopex = DirectCast(ex, MYOB.AccountRight.SDK.ApiOperationException)
-            InterpretMYOBException = "API Operation error:  " + apiopex.Message
+            InterpretMYOBException = "API Operation error:  " + ex.Message
         ElseIf TypeOf ex Is MYOB.AccountRight.SDK.ApiValidationException Then
             Dim apiva = DirectCast(ex, MYOB.AccountRight.SDK.ApiValidationException)
             ' Entries are formatted the same way as for communication errors. A null Errors list

@@ -796,7 +796,7 @@ Module Statement
                 CrtCustSub = CrtSub
                 sXDate = "000000"
             Else
-                CrtCustSub = CInt(AryCustSub(CrtSub))
+                CrtCustSub = AryCustSub(CrtSub)
                 sXDate = AryDate(CrtSub)
             End If
             sCrtCustomer = AryCustName(CrtCustSub)
