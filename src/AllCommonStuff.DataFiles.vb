@@ -115,7 +115,7 @@ Partial Module AllCommonStuff
             Else
                 ' A quote at the start of a field opens a text field unless the next character is
                 ' "$" or "-". The next quote, once text has been gathered, closes it.
-                If sD = Chr(34) Then
+                If sD = ControlChars.Quote Then
                     If sX = "" Then
                         If J < Len(sDataRec) Then
                             sDD = Mid(sDataRec, J + 1, 1)
@@ -147,7 +147,7 @@ Partial Module AllCommonStuff
                     'UPGRADE_WARNING: Couldn't resolve default property of object bBrktNumber. Click for more: 'ms-help://MS.VSCC/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If bNumeric Then sX = sX & ";"
                 End If
-                If sD <> Chr(34) And sD <> sDelimit Then sX = sX & sD
+                If sD <> ControlChars.Quote And sD <> sDelimit Then sX = sX & sD
             End If
         Next J
         ' The text after the last comma is stored only if there is still room. Otherwise it is
@@ -183,7 +183,7 @@ Partial Module AllCommonStuff
         iLen = Len(sDataRec)
         For J = 1 To iLen
             sD = Mid(sDataRec, J, 1)
-            If Asc(sD) = 9 Then
+            If sD = vbTab Then
                 If N < iNbrItems Then
                     N = N + 1
                     'UPGRADE_WARNING: Lower bound of array DataItems was changed from 0 to 1. Click for more: 'ms-help://MS.VSCC/dv_commoner/local/redirect.htm?keyword="0F1C9BE5-1A87-4FDF-D1DC-15D4AFC63B4E"'
@@ -194,7 +194,7 @@ Partial Module AllCommonStuff
                     sX = ""
                 End If
             Else
-                If sD = Chr(34) Then
+                If sD = ControlChars.Quote Then
                     If sX = "" Then
                         If J < Len(sDataRec) Then
                             sDD = Mid(sDataRec, J + 1, 1)
@@ -224,7 +224,7 @@ Partial Module AllCommonStuff
                     'UPGRADE_WARNING: Couldn't resolve default property of object bBrktNumber. Click for more: 'ms-help://MS.VSCC/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If bNumeric Then sX = sX & ";"
                 End If
-                If sD <> Chr(34) And sD <> Chr(44) Then sX = sX & sD
+                If sD <> ControlChars.Quote And sD <> Chr(44) Then sX = sX & sD
             End If
         Next J
         ' Example: "a<tab>b<tab>c" with iNbrItems = 5 gives a, b, c and iNbrItems = 3. With
@@ -405,10 +405,10 @@ Partial Module AllCommonStuff
         sX = sX & vbCrLf & Space(40) & "Click OK to continue"
 
 
-        iMsgR = CShort(MsgBox(sX, _
-                MsgBoxStyle.OkCancel, "Output File"))
-        ' MsgBox returns 1 for OK; anything else ends with iRslt 0.
-        If iMsgR <> 1 Then
+        iMsgR = MsgBox(sX, _
+                MsgBoxStyle.OkCancel, "Output File")
+        ' Anything but OK ends with iRslt 0.
+        If iMsgR <> MsgBoxResult.Ok Then
             iRslt = 0
             Exit Sub
         End If
@@ -543,7 +543,7 @@ L0:
 
         If DontSetDates = 0 Then
             'UPGRADE_WARNING: Couldn't resolve default property of object DontSetDates. Click for more: 'ms-help://MS.VSCC/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-            ReportDate = ReplaceChar(sDataRec, Chr(9), "")
+            ReportDate = ReplaceChar(sDataRec, vbTab, "")
         End If
 
         FmtStr = sDataRec

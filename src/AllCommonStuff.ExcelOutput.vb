@@ -303,7 +303,7 @@ err_OpenExcelFile:
             Case Else : sTxt = "An error has occurred - " & Err.Description
         End Select
         sHdg = "Opening Excel file"
-        iMsgR = MsgBox(sTxt, 0, sHdg)
+        iMsgR = MsgBox(sTxt, MsgBoxStyle.OkOnly, sHdg)
         SetupFailed = True
         ' Execution continues after the failed step, so later lines still run against whatever
         ' objects exist.
@@ -389,7 +389,7 @@ err_CloseOutputFile:
             Case Else : sTxt = "An error has occurred - " & Err.Description
         End Select
         sHdg = "Saving Excel file"
-        iMsgR = MsgBox(sTxt, 0, sHdg)
+        iMsgR = MsgBox(sTxt, MsgBoxStyle.OkOnly, sHdg)
         ExcelFile = 0
         SaveFailed = True
         Resume Next
@@ -426,7 +426,7 @@ err_CloseOutputFile:
                 sX = sX1 & " file has been created as follows:" & vbCrLf & vbCrLf
                 sX = sX & "File Name   " & OutputFileName & vbCrLf & vbCrLf
                 sX = sX & "Folder         " & OutputFilePath & vbCrLf & vbCrLf
-                iMsgR = MsgBox(sX, 0, "Data File Created")
+                iMsgR = MsgBox(sX, MsgBoxStyle.OkOnly, "Data File Created")
             End If
             If (OutputFileAction = "EXCEL") And iRslt And SomethingPrinted Then
                 ' The earlier Excel instance was quit, so a new one is started to show the saved

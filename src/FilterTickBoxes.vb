@@ -46,7 +46,7 @@ Friend Class FilterTickBoxes
         Else
             NewPageFlag = 0 'set = 0 (false) 
             'for a checked box need to set NewPageFlag = true or NewPageFlag = -1
-            If ChkNewPage.CheckState = 1 Then
+            If ChkNewPage.CheckState = CheckState.Checked Then
                 NewPageFlag = True
             End If
             ExitOkay = True
@@ -70,10 +70,8 @@ Friend Class FilterTickBoxes
         If N = 0 Then LblSel.Text = "No entries selected" Else LblSel.Text = N & " entries selected"
     End Sub
     Private Sub LstGroup_MouseUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles LstGroup.MouseUp
-        ' Integer division by the enum flag gives 1 only when the left button alone is pressed.
-        Dim Button As Short = eventArgs.Button \ &H100000
-        ' Keys.Shift is &H10000, so this gives 1 only when Shift is the sole modifier held.
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
+        ' This gives 1 only when Shift is the sole modifier held.
+        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ Keys.Shift
         If Shift = 1 Then
             ' Ticks every item from the first ticked one down to the clicked one; a click above
             ' the first tick changes nothing.

@@ -9,10 +9,10 @@ Imports MYOB.AccountRight.SDK.Services
 Public Class Main_Form
     Private NbrARFiles As Int16
     Private Sub Main_Form_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        ' Esc (27) closes the form. The character is written back unchanged, and only a zero
+        ' Esc closes the form. The character is written back unchanged, and only a zero
         ' character is marked handled.
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        If KeyAscii = 27 Then Call Me.Close()
+        If KeyAscii = Keys.Escape Then Call Me.Close()
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
             eventArgs.Handled = True
@@ -52,7 +52,7 @@ Public Class Main_Form
         ' Without an ini file, help opens at context 1100 on start.
         HelpContextID = 1100
         If NoIniFile Then
-            Dim result As Long = HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
         APIDriver = True
         NewDataSource = False
@@ -148,7 +148,7 @@ Public Class Main_Form
             DataSource.MakeAPIConnection(GotCompanyInfo)
             ' On failure the UID is cleared, so the file counts as not selected.
             If GotCompanyInfo = False Then
-                sX = "Please use Setup / MYOB Connection to connect your data file" & Chr(13) & Chr(10)
+                sX = "Please use Setup / MYOB Connection to connect your data file" & vbCrLf
                 iMsgR = MsgBox(sX, Microsoft.VisualBasic.MsgBoxStyle.Information, "Data File")
                 ReportCompany = "No data file selected"
                 APIFileUID = ""
@@ -284,7 +284,6 @@ EndStart:
         Call MainFormPanelUpdate()
     End Sub
     Public Sub MnuHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnuHelp.Click
-        Dim result As Long
         If Len(HelpFileName) = 0 Then
             MsgBox("Unable to display Help Contents. There is no Help associated with this project.", MsgBoxStyle.Information, Me.Text)
             Exit Sub
@@ -292,7 +291,7 @@ EndStart:
         ' Lets a failed HtmlHelp call be reported through Err instead of throwing.
         On Error Resume Next
         HelpContextID = 20
-        result = HtmlHelp(0, HelpFileName, 15, HelpContextID)
+        HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         If Err.Number Then
             MsgBox(Err.Description)
             Exit Sub

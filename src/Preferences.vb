@@ -30,28 +30,28 @@ Partial Public Class Preferences
     End Sub
 
     Private Sub Exit_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Exit_Renamed.Click
-        ' Flags use -1 for on and 0 for off, matching VB True. CheckState 1 is Checked.
-        If ChkHeader.CheckState = 1 Then
+        ' Flags use -1 for on and 0 for off, matching VB True.
+        If ChkHeader.CheckState = CheckState.Checked Then
             PrintCompanyHdr = -1
         Else
             PrintCompanyHdr = 0
         End If
-        If ChKGSTNo.CheckState = 1 Then
+        If ChKGSTNo.CheckState = CheckState.Checked Then
             PrintGSTNo = -1
         Else
             PrintGSTNo = 0
         End If
-        If ChkNames.CheckState = 1 Then
+        If ChkNames.CheckState = CheckState.Checked Then
             PrintCardName = -1
         Else
             PrintCardName = 0
         End If
-        If ChkBFwd.CheckState = 1 Then
+        If ChkBFwd.CheckState = CheckState.Checked Then
             PrintBalForward = -1
         Else
             PrintBalForward = 0
         End If
-        If ChkCustAddr.CheckState = 1 Then
+        If ChkCustAddr.CheckState = CheckState.Checked Then
             PrintCardAddress = -1
         Else
             PrintCardAddress = 0
@@ -61,7 +61,7 @@ Partial Public Class Preferences
         Else
             PrintAddressNbr = 1
         End If
-        If ChkCardID.CheckState = 1 Then
+        If ChkCardID.CheckState = CheckState.Checked Then
             PrintCardID = -1
         Else
             PrintCardID = 0
@@ -71,44 +71,44 @@ Partial Public Class Preferences
         Else
             PrintInvNbr = 0
         End If
-        If ChkOrderNbr.CheckState = 1 Then
+        If ChkOrderNbr.CheckState = CheckState.Checked Then
             PrintOrder = -1
         Else
             PrintOrder = 0
         End If
-        If ChkBoth.CheckState = 1 Then
+        If ChkBoth.CheckState = CheckState.Checked Then
             PrintOrderandInvoice = -1
         Else
             PrintOrderandInvoice = 0
         End If
-        If ChkAgeing.CheckState = 1 Then
+        If ChkAgeing.CheckState = CheckState.Checked Then
             PrintAgeing = -1
         Else
             PrintAgeing = 0
         End If
-        If ChkNoHdgs.CheckState = 1 Then
+        If ChkNoHdgs.CheckState = CheckState.Checked Then
             NoHeadingsRqd = -1
         Else
             NoHeadingsRqd = 0
         End If
-        If ChkText.CheckState = 1 Then
+        If ChkText.CheckState = CheckState.Checked Then
             PrintText = -1
         Else
             PrintText = 0
         End If
-        If ChkDate.CheckState = 1 Then
+        If ChkDate.CheckState = CheckState.Checked Then
             DatefromKeys = -1
         Else
             DatefromKeys = 0
         End If
-        If ChkDisc.CheckState = 1 Then
+        If ChkDisc.CheckState = CheckState.Checked Then
             PrintGroupDisc = -1
         Else
             PrintGroupDisc = 0
         End If
         ' This must stay after the ChkDate block. Entering the statement date only also forces
         ' keyboard date entry, overriding whatever ChkDate set.
-        If ChkStmtOnly.CheckState = 1 Then
+        If ChkStmtOnly.CheckState = CheckState.Checked Then
             StatementDateOnly = -1
             DatefromKeys = -1
         Else
@@ -119,7 +119,7 @@ Partial Public Class Preferences
         Else
             ExcludeHeadOff = 0
         End If
-        If ChkHeadIdent.CheckState = 1 Then
+        If ChkHeadIdent.CheckState = CheckState.Checked Then
             ' With the box ticked and no text entered, the dialog stays open with no message, but
             ' every setting assigned above is already stored.
             If TxtHeadOffIdent.Text = "" Then
@@ -131,7 +131,7 @@ Partial Public Class Preferences
             PrintHeadOffID = 0
             HeadOffIDText = ""
         End If
-        If ChkExcludeHO.CheckState = 1 Then
+        If ChkExcludeHO.CheckState = CheckState.Checked Then
             ExcludeHeadOff = -1
         Else
             ExcludeHeadOff = 0
@@ -155,7 +155,7 @@ Partial Public Class Preferences
         End If
         If StatementChoice = "" Then StatementChoice = "Formatted_Statements"
 
-        If (ChkEmail.CheckState = 1) Then
+        If (ChkEmail.CheckState = CheckState.Checked) Then
             SendEmail = -1
         Else
             SendEmail = 0
@@ -194,9 +194,9 @@ Partial Public Class Preferences
         If BarcodeField = "Fld2" And ConversionField = 2 Then Okay = False
         If BarcodeField = "Fld3" And ConversionField = 3 Then Okay = False
         If Not Okay Then
-            sTxt = "Invoice Options:" & Chr(13) & Chr(10)
-            sTxt &= "The Barcode and Conversion fields may not be the same" & Chr(13) & Chr(10)
-            N = MsgBox(sTxt, 0, "Same Fields")
+            sTxt = "Invoice Options:" & vbCrLf
+            sTxt &= "The Barcode and Conversion fields may not be the same" & vbCrLf
+            N = MsgBox(sTxt, MsgBoxStyle.OkOnly, "Same Fields")
             Exit Sub
         End If
 
@@ -210,7 +210,7 @@ Partial Public Class Preferences
         ' otherwise the previous GroupBoxNbr is kept.
         N = CmbGroup.SelectedIndex + 1
         If N = 0 And GroupBoxNbr = 0 Then
-            N = MsgBox("Please use down arrow and select a Custom List for Groups", 0, "Custom List")
+            N = MsgBox("Please use down arrow and select a Custom List for Groups", MsgBoxStyle.OkOnly, "Custom List")
             Exit Sub
         End If
 
@@ -228,7 +228,7 @@ Partial Public Class Preferences
 
         N = CmbBranch.SelectedIndex + 1
         If N = 0 And StoreBoxNbr = 0 Then
-            N = MsgBox("Please use down arrow and select a Custom List for 'Business Type'", 0, "Custom List")
+            N = MsgBox("Please use down arrow and select a Custom List for 'Business Type'", MsgBoxStyle.OkOnly, "Custom List")
             Exit Sub
         End If
         If N > 0 Then StoreBoxNbr = N
@@ -246,9 +246,9 @@ Partial Public Class Preferences
 
         ' Grouping and business type must come from different boxes.
         If GroupBoxNbr = StoreBoxNbr Then
-            sTxt = "Group Options:" & Chr(13) & Chr(10)
-            sTxt &= "The 'Business Type' box must be different to the 'Group' box" & Chr(13) & Chr(10)
-            N = MsgBox(sTxt, 0, "Incorrect Group or Business details")
+            sTxt = "Group Options:" & vbCrLf
+            sTxt &= "The 'Business Type' box must be different to the 'Group' box" & vbCrLf
+            N = MsgBox(sTxt, MsgBoxStyle.OkOnly, "Incorrect Group or Business details")
             Exit Sub
         End If
 
@@ -298,30 +298,30 @@ Partial Public Class Preferences
     If Not CustomListsLoaded Then GetCustomLists
 
         If PrintCompanyHdr <> 0 Then
-            ChkHeader.CheckState = 1
+            ChkHeader.CheckState = CheckState.Checked
         Else
-            ChkHeader.CheckState = 0
+            ChkHeader.CheckState = CheckState.Unchecked
         End If
 
         If PrintGSTNo <> 0 Then
-            ChKGSTNo.CheckState = 1
+            ChKGSTNo.CheckState = CheckState.Checked
         Else
-            ChKGSTNo.CheckState = 0
+            ChKGSTNo.CheckState = CheckState.Unchecked
         End If
         If PrintCardName <> 0 Then
-            ChkNames.CheckState = 1
+            ChkNames.CheckState = CheckState.Checked
         Else
-            ChkNames.CheckState = 0
+            ChkNames.CheckState = CheckState.Unchecked
         End If
         If PrintBalForward <> 0 Then
-            ChkBFwd.CheckState = 1
+            ChkBFwd.CheckState = CheckState.Checked
         Else
-            ChkBFwd.CheckState = 0
+            ChkBFwd.CheckState = CheckState.Unchecked
         End If
         If PrintCardAddress <> 0 Then
-            ChkCustAddr.CheckState = 1
+            ChkCustAddr.CheckState = CheckState.Checked
         Else
-            ChkCustAddr.CheckState = 0
+            ChkCustAddr.CheckState = CheckState.Unchecked
         End If
         If PrintAddressNbr = 2 Then
             OptAddr2.Checked = True
@@ -329,70 +329,70 @@ Partial Public Class Preferences
             OptAddr1.Checked = True
         End If
         If PrintCardID <> 0 Then
-            ChkCardID.CheckState = 1
+            ChkCardID.CheckState = CheckState.Checked
         Else
-            ChkCardID.CheckState = 0
+            ChkCardID.CheckState = CheckState.Unchecked
         End If
 
         If PrintOrder <> 0 Then
-            ChkOrderNbr.CheckState = 1
+            ChkOrderNbr.CheckState = CheckState.Checked
         Else
             ChkOrderNbr.Checked = False
         End If
 
     If PrintInvNbr <> 0 Then
-      ChkInvNbr.CheckState = 1
+      ChkInvNbr.CheckState = CheckState.Checked
     Else
       ChkInvNbr.Checked = False
         End If
         If PrintOrderandInvoice <> 0 Then
-            ChkBoth.CheckState = 1
+            ChkBoth.CheckState = CheckState.Checked
         Else
-            ChkBoth.CheckState = 0
+            ChkBoth.CheckState = CheckState.Unchecked
         End If
         If PrintAgeing <> 0 Then
-            ChkAgeing.CheckState = 1
+            ChkAgeing.CheckState = CheckState.Checked
         Else
-            ChkAgeing.CheckState = 0
+            ChkAgeing.CheckState = CheckState.Unchecked
         End If
         If NoHeadingsRqd <> 0 Then
-            ChkNoHdgs.CheckState = 1
+            ChkNoHdgs.CheckState = CheckState.Checked
         Else
-            ChkNoHdgs.CheckState = 0
+            ChkNoHdgs.CheckState = CheckState.Unchecked
         End If
         If PrintText <> 0 Then
-            ChkText.CheckState = 1
+            ChkText.CheckState = CheckState.Checked
         Else
-            ChkText.CheckState = 0
+            ChkText.CheckState = CheckState.Unchecked
         End If
         If DatefromKeys <> 0 Then
-            ChkDate.CheckState = 1
+            ChkDate.CheckState = CheckState.Checked
         Else
-            ChkDate.CheckState = 0
+            ChkDate.CheckState = CheckState.Unchecked
         End If
         If StatementDateOnly <> 0 Then
-            ChkStmtOnly.CheckState = 1
+            ChkStmtOnly.CheckState = CheckState.Checked
         Else
-            ChkStmtOnly.CheckState = 0
+            ChkStmtOnly.CheckState = CheckState.Unchecked
         End If
         If PrintGroupDisc <> 0 Then
-            ChkDisc.CheckState = 1
+            ChkDisc.CheckState = CheckState.Checked
         Else
-            ChkDisc.CheckState = 0
+            ChkDisc.CheckState = CheckState.Unchecked
         End If
         If ExcludeHeadOff <> 0 Then
-            ChkExcludeHO.CheckState = 1
+            ChkExcludeHO.CheckState = CheckState.Checked
         Else
-            ChkExcludeHO.CheckState = 0
+            ChkExcludeHO.CheckState = CheckState.Unchecked
         End If
         If PrintHeadOffID <> 0 Then
-            ChkHeadIdent.CheckState = 1
+            ChkHeadIdent.CheckState = CheckState.Checked
             ' This default label is written back to the global, so it is stored even if the text
             ' box is not edited.
             If HeadOffIDText = "" Then HeadOffIDText = "Store ID"
             TxtHeadOffIdent.Text = HeadOffIDText
         Else
-            ChkHeadIdent.CheckState = 0
+            ChkHeadIdent.CheckState = CheckState.Unchecked
         End If
         TxtUOM.Text = DefaultUOM
 
@@ -441,9 +441,9 @@ Partial Public Class Preferences
 
         If SendEmail <> 0 Then
 
-            ChkEmail.CheckState = 1
+            ChkEmail.CheckState = CheckState.Checked
         Else
-            ChkEmail.CheckState = 0
+            ChkEmail.CheckState = CheckState.Unchecked
         End If
 
         If XMLRunMode = "" Then XMLRunMode = "Test"
@@ -530,7 +530,7 @@ Partial Public Class Preferences
     End If
     If e.KeyCode = Keys.F1 Then
       OneReport.AssignHelpID(HelpContextID)
-      HtmlHelp(0, HelpFileName, 15, HelpContextID)
+      HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End If
   End Sub
 

@@ -102,7 +102,7 @@ Partial Module XMLInvoices
         SendingFiles = ""
         ShowPrtDialog = -1
         SomethingPrinted = 0
-        sDQ = Chr(34)
+        sDQ = ControlChars.Quote
         TotAddedSub = 0
         TotArySub = 0
         TotDiscSub = 0
@@ -590,10 +590,10 @@ Partial Module XMLInvoices
             ' marker. For example, Email Subject "Invoices" gives Invoices.
             N = InStr(UCase(sTxt), "EMAIL SUBJECT")
             If N > 0 Then
-                N = InStr(sTxt, Chr(34))
+                N = InStr(sTxt, ControlChars.Quote)
                 If N > 0 Then
                     sTxt = Mid(sTxt, N + 1)
-                    N = InStr(sTxt, Chr(34))
+                    N = InStr(sTxt, ControlChars.Quote)
                     If N > 0 Then
                         EmailSubjectText = VB.Left(sTxt, N - 1)
                     End If
@@ -1437,7 +1437,7 @@ NextInvoice:
                 '*************************************************************************
                 If sLastCustomer <> "" Then
                     ' On a new invoice number the previous XML invoice is totalled, then closed
-                    ' and emailed in per-file mode. A new file is opened at 1354 in the same mode.
+                    ' and emailed in per-file mode. A new file is opened below in the same mode.
                     ' The total has to be written before closing, and the file has to be closed
                     ' before emailing.
                     If XMLCreateFile And sCrtInvNo <> sLastInvNo Then
@@ -1707,7 +1707,7 @@ WrapUp:
         '   Send email file
         '***************************************************************************
         If XMLCreateFile And TotSortSub > 0 Then
-            ' In per-file mode this sends the last file, closed at 1569. In single-file mode it is
+            ' In per-file mode this sends the last file, closed just above. In single-file mode it is
             ' the only email sent.
             If SendEmail Then
                 EmailXMLFile()
