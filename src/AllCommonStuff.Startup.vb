@@ -331,7 +331,7 @@ ErrorHandler:
         Okay = True
         ' When Excel is not to be opened, the later format is assumed and no version check is
         ' made.
-        If DontOPenExcel = True Then
+        If DontOpenExcel = True Then
             Excel2003 = False
         Else
             Try

@@ -255,7 +255,7 @@ Partial Module AllCommonStuff
     Public DBaseContact As String
     Public DefaultPrinter As String
     Public DefaultSourceAc As String
-    Public DontOPenExcel As Boolean
+    Public DontOpenExcel As Boolean
     Public DoubleSpacing As Short
     Public EscapeKeyPressed As Boolean
     Public EventInterval As Int32
@@ -1003,7 +1003,7 @@ Partial Module AllCommonStuff
     Public sSplitAddr() As String
     Public sStatus As String
     Public sXSupplInv As String
-    Public sTAxDescr As String
+    Public sTaxDescr As String
     Public sTemp As String
     Public sValue As String
     Public sXFile As String

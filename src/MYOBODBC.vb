@@ -414,7 +414,7 @@ Module MYOBODBC
          XCrtGuid = Result.UID
          sCrtUID = Result.UID.ToString()
          sTaxCode = Result.Code
-         sTAxDescr = Result.Description
+         sTaxDescr = Result.Description
          sX = Result.Type.ToString
          Try
             sCollAcCode = Result.TaxCollectedAccount.DisplayID
